@@ -1,0 +1,60 @@
+Imports System.Windows.Forms
+Imports System.Drawing
+
+''' <summary>
+''' Every box is placed directly on HostForm and kept in the list in the same order, so Remove can
+''' take the last one from both.
+''' </summary>
+Public Class ClsCheckBox
+    Inherits CollectionBase
+
+    Private ReadOnly HostForm As Form
+
+    Public Function AddNewCheckBox() As CheckBox
+        On Error Resume Next
+        Dim afanktBox As New CheckBox()
+        afanktBox.Font = defaultFont
+
+        List.Add(afanktBox)
+
+        HostForm.Controls.Add(afanktBox)
+        AddHandler afanktBox.CheckedChanged, AddressOf CheckedChangedHandler
+
+        afanktBox.Height = 18
+        Return afanktBox
+    End Function
+
+    ''' <summary>
+    ''' The constructor already adds one box, so Count starts at 1 and RemoveAllBoxes also removes
+    ''' that first box.
+    ''' </summary>
+    Public Sub New(host As Form)
+        HostForm = host
+        AddNewCheckBox()
+    End Sub
+
+    Default Public ReadOnly Property Item(index As Integer) As CheckBox
+        Get
+            Return DirectCast(List(index), CheckBox)
+        End Get
+    End Property
+
+    Public Sub CheckedChangedHandler(sender As Object, e As EventArgs)
+        Dim art As CheckBox = DirectCast(sender, CheckBox)
+        SokCheckBoxChanged(DirectCast(art.Parent, Form), art)
+    End Sub
+
+    Public Sub RemoveAllBoxes()
+        While Count <> 0
+            Remove()
+        End While
+    End Sub
+
+    Public Sub Remove()
+        If Count > 0 Then
+            HostForm.Controls.Remove(Item(Count - 1))
+            List.RemoveAt(Count - 1)
+        End If
+    End Sub
+
+End Class

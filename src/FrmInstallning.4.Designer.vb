@@ -1,0 +1,51 @@
+Partial Class FrmInstallning
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents Label40 As System.Windows.Forms.Label
+    Public WithEvents TextBox36 As System.Windows.Forms.TextBox
+    Public WithEvents Label41 As System.Windows.Forms.Label
+    Public WithEvents TextBox37 As System.Windows.Forms.TextBox
+    Public WithEvents Label42 As System.Windows.Forms.Label
+    Public WithEvents TextBox38 As System.Windows.Forms.TextBox
+    Public WithEvents Label43 As System.Windows.Forms.Label
+    Public WithEvents TextBox39 As System.Windows.Forms.TextBox
+    Public WithEvents Label44 As System.Windows.Forms.Label
+    Public WithEvents TextBox40 As System.Windows.Forms.TextBox
+    Public WithEvents Label45 As System.Windows.Forms.Label
+    Public WithEvents TextBox41 As System.Windows.Forms.TextBox
+    Public WithEvents Label46 As System.Windows.Forms.Label
+    Public WithEvents TextBox42 As System.Windows.Forms.TextBox
+    Public WithEvents Label47 As System.Windows.Forms.Label
+    Public WithEvents CheckBox11 As System.Windows.Forms.CheckBox
+    Public WithEvents CheckBox12 As System.Windows.Forms.CheckBox
+    Public WithEvents Button5 As System.Windows.Forms.Button
+    Public WithEvents CheckBox13 As System.Windows.Forms.CheckBox
+    Public WithEvents CheckBox14 As System.Windows.Forms.CheckBox
+    Public WithEvents Button6 As System.Windows.Forms.Button
+    Public WithEvents CheckBox15 As System.Windows.Forms.CheckBox
+    Public WithEvents CheckBox16 As System.Windows.Forms.CheckBox
+    Public WithEvents CheckBox17 As System.Windows.Forms.CheckBox
+    Public WithEvents CheckBox18 As System.Windows.Forms.CheckBox
+    Public WithEvents CheckBox19 As System.Windows.Forms.CheckBox
+    Public WithEvents CheckBox20 As System.Windows.Forms.CheckBox
+    Public WithEvents Label48 As System.Windows.Forms.Label
+    Public WithEvents Label49 As System.Windows.Forms.Label
+    Public WithEvents TextBox43 As System.Windows.Forms.TextBox
+    Public WithEvents Label50 As System.Windows.Forms.Label
+    Public WithEvents TextBox44 As System.Windows.Forms.TextBox
+    Public WithEvents TextBox45 As System.Windows.Forms.TextBox
+    Public WithEvents TextBox46 As System.Windows.Forms.TextBox
+    Public WithEvents Label51 As System.Windows.Forms.Label
+    Public WithEvents Label52 As System.Windows.Forms.Label
+    Public WithEvents Label53 As System.Windows.Forms.Label
+    Public WithEvents Button7 As System.Windows.Forms.Button
+    Public WithEvents TextBox47 As System.Windows.Forms.TextBox
+    Public WithEvents TextBox48 As System.Windows.Forms.TextBox
+    Public WithEvents Button8 As System.Windows.Forms.Button
+    Public WithEvents Label54 As System.Windows.Forms.Label
+    Public WithEvents Label55 As System.Windows.Forms.Label
+    Public WithEvents btnfarg4 As System.Windows.Forms.Button
+    Public WithEvents btnfarg3 As System.Windows.Forms.Button
+    Public WithEvents btnfarg2 As System.Windows.Forms.Button
+    Public WithEvents btnfarg1 As System.Windows.Forms.Button
+End Class

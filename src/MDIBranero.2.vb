@@ -1,0 +1,4 @@
+Partial Public Class MDIBranero
+    Inherits System.Windows.Forms.Form
+
+End Class
