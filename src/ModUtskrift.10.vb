@@ -5,8 +5,6 @@ Partial Module ModUtskrift
 
 
 
-    Private mmStil() As Integer
-    Private mmFont() As Integer
 
 
 

@@ -3,14 +3,6 @@ Imports System.Drawing.Printing
 
 Partial Module ModUtskrift
 
-    Private m1Farg() As Integer
-    Private m1Font() As Integer
-    Private m2Stil() As Integer
-    Private m2Farg() As Integer
-    Private m2Font() As Integer
-    Private mm2Stil() As Integer
-    Private mm2Farg() As Integer
-    Private mm2Font() As Integer
 
 #Region "DocPPFamilj"
 

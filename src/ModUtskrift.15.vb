@@ -1,7 +1,6 @@
 Imports System.Data.OleDb
 
 Partial Module ModUtskrift
-    Friend Property Ppd As PrintPreviewDialog
 
     ' anger om tavla ska skirvas ut
     Public Function StamPers(ByVal pnIn As Long, ByVal antgen As Integer, ByVal cn As OleDbConnection,

@@ -4,7 +4,7 @@ Partial Module ModUtskrift
     '   Printing
     '-------------------------------------------------------------------------
 
-    Private Sub PdfMouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Ppd.MouseDown
+    Private Sub PdfMouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs)
 
         Dim settings = New System.Drawing.Printing.PrinterSettings
         Dim OldPrinterName As String = settings.PrinterName
@@ -65,7 +65,7 @@ Partial Module ModUtskrift
         AntalUtskriftsFönster = 0
     End Sub
 
-    Private Sub MyPrintItemClicked(sender As Object, e As System.EventArgs) Handles Ppd.MouseClick
+    Private Sub MyPrintItemClicked(sender As Object, e As System.EventArgs)
         Dim settings = New System.Drawing.Printing.PrinterSettings
         Dim OldPrinterName As String = settings.PrinterName
 

@@ -1,6 +1,5 @@
 Partial Module ModUtskrift
 
-    Private mmFarg() As Integer
 
     ''' <summary>
     ''' Prints one page of the indented descendants list with dots, generation numbers and

@@ -421,19 +421,19 @@ Partial Module ModUtskrift
     ''' The map and settings handlers always pass MouseButtons.Left, whichever mouse button was
     ''' pressed.
     ''' </summary>
-    Private Sub ÄttlMouseDown(sender As Object, e As MouseEventArgs) Handles Ppd.MouseDown
+    Private Sub ÄttlMouseDown(sender As Object, e As MouseEventArgs)
         modSlaktKartor.Attling(pnAktTavla, MouseButtons.Left)
     End Sub
 
-    Private Sub AnorMouseDown(sender As Object, e As MouseEventArgs) Handles Ppd.MouseDown
+    Private Sub AnorMouseDown(sender As Object, e As MouseEventArgs)
         modSlaktKartor.Anor(pnAktTavla, MouseButtons.Left)
     End Sub
 
-    Private Sub InstMouseDown(sender As Object, e As MouseEventArgs) Handles Ppd.MouseDown
+    Private Sub InstMouseDown(sender As Object, e As MouseEventArgs)
         Installningar_Tavla_Ladda(AktTavla, MouseButtons.Left, "Utskrift")
     End Sub
 
-    Private Sub HtmlMouseDown(sender As Object, e As MouseEventArgs) Handles Ppd.MouseDown
+    Private Sub HtmlMouseDown(sender As Object, e As MouseEventArgs)
         On Error Resume Next
         Dim sparaDialog As New SaveFileDialog
         ' The HTML folder is looked up only while it is still empty. After that, the stored value
@@ -454,7 +454,7 @@ Partial Module ModUtskrift
         End If
     End Sub
 
-    Private Sub HtmlMassMouseDown(sender As Object, e As MouseEventArgs) Handles Ppd.MouseDown
+    Private Sub HtmlMassMouseDown(sender As Object, e As MouseEventArgs)
         On Error Resume Next
         ' The HTML batch export is the only handler here that passes on the mouse button that was
         ' actually pressed.

@@ -831,6 +831,49 @@ Module modDatahant
         Return counter
     End Function
 
+    ''' <summary>Öppnar fadderformen för person pn med faddrarna ur tb(14): fadderns nummer
+    ''' och text, eller fadderns namn inom parentes när texten saknas. Är formen redan öppen
+    ''' stänger ett högerklick den och ett vänsterklick ger den fokus.</summary>
+    Public Sub Ladda_Fadder(pn As Long, musKnapp As MouseButtons)
+        On Error Resume Next
+        If pn = 0 Then Exit Sub
+        If IsFormOpen(Fadder) Then
+            If musKnapp = MouseButtons.Right Then
+                Fadder.Close()
+            ElseIf musKnapp = MouseButtons.Left Then
+                Fadder.Focus()
+            End If
+            Exit Sub
+        End If
+        Dim i As Integer, h As Integer
+        Dim fadNr(0) As Integer, fadText(0) As String
+        Dim cn As New OleDb.OleDbConnection(ConnString(""))
+        cn.Open()
+        Dim namn As String = PersUppg_Inst(cn, pn, "")
+        Dim antal As Integer = Fadder_Data(pn, tb(14), fadNr, fadText, cn)
+        ' Minst fem rader och alltid en tom rad efter faddrarna.
+        If antal < 4 Then h = 5 Else h = antal + 1
+        ReDim Text_FadNr(h)
+        ReDim Text_FadText(h)
+        ReDim lblFadder(1)
+        Fadder = Ladda_TvåKolumnTabell(Fadder, pn, tb(14), h, lblFadder, Text_FadNr, Text_FadText)
+        Fadder.Text = tb(14) & ": " & namn
+        Fadder.Tag = pn
+        lblFadder(0).Text = "Fadder"
+        lblFadder(1).Text = "Text"
+        For i = 0 To antal - 1
+            If fadNr(i) > 0 Then Text_FadNr(i).Text = fadNr(i)
+            Text_FadText(i).Text = fadText(i)
+            If fadText(i) = "" And fadNr(i) > 0 Then Text_FadText(i).Text = "(" & PersUppg_Inst(cn, fadNr(i), "") & ")"
+        Next
+        cn.Close()
+        ' Resize_frmInmatning räknar höjden för t + 2 rader: rubriken och h rutor.
+        Text_FadNr(4).Tag = h - 1
+        Fadder.Show()
+        Form_Oppna(Fadder, AktuellPerson.Left + AktuellPerson.Width, 0, FormDefaultVidd, 0)
+        Resize_TvåkolumnTabell(Fadder, 0.25, lblFadder, Text_FadNr, Text_FadText)
+    End Sub
+
     ''' <summary>Kommandot öppnar notisform, med personen från personkartan angiven
     ''' <para>f är inskickat formnamnet från personkarta</para></summary>
     Public Sub Notis_Open(f As System.Windows.Forms.Form, musknapp As MouseButtons)
@@ -3219,7 +3262,7 @@ Module modDatahant
         Dim cntr As Integer
 
         maxvärde = MaxNrITabell(tb(1), pf(0), cn)
-        antalVärden = AntalVärden(tb(1), cn)
+        antalVärden = modDatahant.AntalVärden(tb(1), cn)
 
         ' Three cases skip the search and take max + 1: the setting maxnr is anything but "False",
         ' an import is running, or the row count equals the highest number, which means 1..max are

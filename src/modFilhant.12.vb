@@ -1,6 +1,5 @@
 Partial Module modFilhant
 
-    Public Const FormDefaultVidd As Integer = 300
 
 
     Public Sub Ladda_Referens_Knappar(ByVal f As Form)

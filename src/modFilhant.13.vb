@@ -5,7 +5,7 @@ Imports System.Reflection
 Imports QuataFen.DataModuleUtskrifter
 Imports io = System.IO
 
-Module modFilhant
+Partial Module modFilhant
 
 #Region "Variabler"
 
@@ -15,22 +15,11 @@ Module modFilhant
    Public WebFönsterBrowser As WebBrowser
    Public cmbWebFönster As ToolStripComboBox
    ' DECLARE CONSTANTS
-   Public Const FormDefaultVidd = 300
    'Vid teckensnittsändringar
    Public menyFont, ledtextFont, inmatningsFont As Font
    'FontColors
    Public menyFontColor, ledtextFontColor, inmatningsFontColor As Color
-   Public localhelp As Boolean
 
-  Public tStrip As ToolStrip
-  Public tSizeDefault As Integer
-  Public tSize As Integer
-  Public autotext As Boolean
-  Public autoperson As Boolean
-  Public visningDefault As String
-  Public Installning As FrmInstallning
-  Public forslagsFarg As Color
-  Public markeringsFarg As Color
 
 #End Region
 

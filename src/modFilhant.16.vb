@@ -1,6 +1,5 @@
 Partial Module modFilhant
 
-    Public Const FormDefaultVidd As Integer = 300
 
 
     ''' <summary>

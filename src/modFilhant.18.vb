@@ -1,8 +1,5 @@
 Partial Module modFilhant
 
-    Public Inmatning As frmAllman, Vigsel As frmAllman, XTab1 As frmAllman, XTab2 As frmAllman,
-        XTab3 As frmAllman, XTab4 As frmAllman, XTab5 As frmAllman, XTab6 As frmAllman, XTab7 As frmAllman,
-        XTab8 As frmAllman, XTab9 As frmAllman
 
 
     ' Töm text och kryssrutor. Återställer visningen :

@@ -1,4 +1,4 @@
-Module modFilhant
+Partial Module modFilhant
 
     Structure BytaPlats
         Dim postnr As Long

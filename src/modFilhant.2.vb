@@ -1,6 +1,5 @@
 Partial Module modFilhant
 
-    Public Const FormDefaultVidd As Integer = 300
 
     Public Sub VisaHjalp(ByVal f As Form, ByVal MusKnapp As MouseButtons, Optional ByVal anrop As String = "")
         On Error Resume Next

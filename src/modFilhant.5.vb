@@ -2,7 +2,6 @@ Imports System.Data.OleDb
 
 Partial Module modFilhant
     ' Inmatning/Redigering/Läsning
-    Public Const FormDefaultVidd As Integer = 300
     ' Memo
     ' Används för att tala om att innehållet får sparas
     ' Referens läsning

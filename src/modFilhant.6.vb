@@ -6,7 +6,6 @@ Imports System.Data.OleDb
 
 Partial Module modFilhant
 
-    Public Const FormDefaultVidd As Integer = 300
 
 
 

@@ -145,7 +145,6 @@ Partial Module modFilhant
 
     End Sub
 
-    Public Const FormDefaultVidd As Integer = 300
     ''' <summary>
     ''' Opens the note window for person pn; pn = 0 does nothing. While it is open, a right click
     ''' closes it, a left click focuses it, and no second window is opened.

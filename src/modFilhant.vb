@@ -571,10 +571,6 @@ Partial Module modFilhant
 		Next
 	End Sub
 
-	Private Enum BytaPlats
-		Personer = 1
-		Familjer = 2
-	End Enum
 	Private bPlatsPers As BytaPlats
 	Private bPlatsFam As BytaPlats
 

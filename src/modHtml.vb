@@ -506,7 +506,7 @@ Partial Module modHtml
 
     End Function
 
-    Public Sub OK_Html_DoldaListanOrt_PlockaUt()
+    Public Function OK_Html_DoldaListanOrt_PlockaUt() As Integer
         On Error Resume Next
 
         Dim ii As Integer = 0
@@ -542,8 +542,9 @@ Partial Module modHtml
 
             Application.DoEvents()
         Next listInd
+        Return ii
 
-    End Sub
+    End Function
 
     Public Sub OK_Html_3(ByVal f As System.Windows.Forms.Form, ByVal musKnapp As System.Windows.Forms.MouseButtons)
         On Error Resume Next

@@ -3,7 +3,7 @@ Imports QuataFen.modFilhant
 Imports QuataFen.ModCreateDbase
 
 
-Module modSokning
+Partial Module modSokning
 
     Public Sub Ladda_SokText(ByVal MusKnapp As MouseButtons)
 
@@ -796,6 +796,165 @@ Module modSokning
             .FormBorderStyle = FormBorderStyle.FixedSingle
 
         End With
+
+    End Sub
+
+    ''' <summary>
+    ''' Builds the search window SokXtabN for the X-table tbX(nr): boxes 0-4 for the person's
+    ''' number, names, birth date and parish, then one for each of the table's own fields, each
+    ''' row with search, sort and output boxes as OKSokXTab reads them. An empty tavla gives an
+    ''' MDI child with a result list; any other tavla a modal dialog whose OK fills
+    ''' SokXtabNListPnr for that chart. An open window is toggled as the other searches are.
+    ''' </summary>
+    Public Sub Ladda_SokXtabell(ByVal nr As Integer, ByVal f As Form, ByVal musKnapp As MouseButtons, ByVal tavla As String)
+
+        On Error Resume Next
+
+        If DBName = "" Or tbX(nr) = "" Then Exit Sub
+        If pRuta(0).Tag Is Nothing Or pRuta(0).Tag Is "" Then Exit Sub
+        Dim modal As Boolean = (tavla <> "")
+        If modal Then f.Close()
+
+        If IsFormOpen(f) Then
+            If MusKnapp = MouseButtons.Right Then
+                f.Close()
+            ElseIf MusKnapp = MouseButtons.Left Then
+                SokXForm_kontroller(f, Lab_SokX, Text_SokX, Text_SortX, Text_UtX)
+                f.Focus()
+            End If
+            Exit Sub
+        End If
+
+        Dim b As Integer, pos As Integer
+        Dim cn As New OleDb.OleDbConnection(ConnString(""))
+        cn.Open()
+        Dim bf(0) As String
+        Dim antalFält As Integer = FältnamnTabell(DBName, tbX(nr), bf, cn)
+        cn.Close()
+        ' As in OKSokXTab, a table whose second field is not Ordning moves the boxes one step.
+        If Left(bf(1), 7) <> "Ordning" Then pos = 1
+        Dim antText As Integer = antalFält + 2 + pos
+        Dim namn() As String = {pf(0), pf(3), pf(4), pf(5), pf(7)}
+        ReDim Preserve namn(antalFält + 2)
+        For b = 5 To antalFält + 2
+            namn(b) = bf(b - 3)
+        Next
+        Dim lab(antText + 6) As Label, sok(antText) As TextBox, sort(antText) As TextBox, ut(antText) As TextBox
+        Dim knappar(10) As ToolStripButton
+        Dim lv As ListView = Nothing
+
+        Dim fx As New frmAllman
+        f = fx
+        If Not modal Then f.MdiParent = MDIBranero
+        f.Icon = My.Resources.ResourceAna.sok
+        f.Name = "SokXTab" & nr
+        f.Tag = f.Name
+        ' OKSokXTab reads the table number from the first character after the first space.
+        f.Text = "Sökning " & tbX(nr)
+        If modal Then
+            tStrip_SokXTab(nr) = Ladda_SokList_Knappar(f, knappar)
+        Else
+            tStrip_SokXTab(nr) = Ladda_Sok_Knappar(f, knappar, lbl_Antal_SokXTab(nr), lbl_Tom_SokXTab(nr))
+        End If
+        For b = 0 To 9
+            tBtn_SokXTab(nr, b) = knappar(b)
+        Next
+
+        ' Labels 0-4 and 11 on head the boxes, 5-7 the three groups and 8-10 the columns.
+        lblLedtext = New ClsLabelInmatning(f)
+        For b = 0 To antText + 6
+            If b > 0 Then lblLedtext.AddNewLabel()
+            lab(b) = lblLedtext(b)
+            lab(b).BackColor = gFarg(0)
+        Next
+        lab(5).Text = pf(18)
+        lab(6).Text = pf(19)
+        lab(7).Text = tbX(nr)
+        For b = 8 To 10
+            lab(b).Text = pf(b + 13)
+            lab(b).TextAlign = ContentAlignment.MiddleCenter
+        Next
+
+        Dim x As Integer = lab(0).Width, y As Integer = 140 * winSize, vSpac As Integer = 35 * winSize
+        SokTxtInmatning = New ClsTextboxInmatning(f)
+        For b = 1 To 3 * antText + 2
+            SokTxtInmatning.AddNewTextbox()
+        Next
+        Dim topp As Integer = tStrip_SokXTab(nr).Height + 1, hf As Integer = lab(0).Height + 1
+        lab(8).Left = x + 1
+        lab(8).Width = y - 1
+        lab(9).Left = x + y
+        lab(10).Left = x + y + vSpac
+        For b = 8 To 10
+            lab(b).Top = topp
+            If b > 8 Then lab(b).Width = vSpac - 2
+        Next
+        topp += hf
+        For b = 0 To antText
+            If b = 0 Or b = 3 Or b = 5 Then
+                With lab(If(b = 0, 5, If(b = 3, 6, 7)))
+                    .Top = topp
+                    .Width = x + y + 2 * vSpac
+                End With
+                topp += hf
+            End If
+            sok(b) = SokTxtInmatning(b)
+            sort(b) = SokTxtInmatning(b + antText + 1)
+            ut(b) = SokTxtInmatning(b + 2 * antText + 2)
+            sok(b).Left = x
+            sok(b).Width = y
+            sort(b).Left = x + y
+            ut(b).Left = x + y + vSpac
+            sort(b).Width = vSpac
+            ut(b).Width = vSpac
+            sort(b).TextAlign = HorizontalAlignment.Center
+            ut(b).TextAlign = HorizontalAlignment.Center
+            With lab(If(b <= 4, b, b + 6))
+                .Text = If(b < pos, bf(1), namn(b - pos))
+                .Top = topp
+            End With
+            sok(b).Top = topp
+            sort(b).Top = topp
+            ut(b).Top = topp
+            topp += hf
+        Next
+
+        If Not modal Then
+            SortListView = New ClsListView(f)
+            lv = SortListView(0)
+            lv.Name = "Sökresultat"
+        End If
+        Select Case nr
+            Case 1 : SokXtab1 = fx : Lab_SokX1 = lab : Text_SokX1 = sok : Text_SortX1 = sort : Text_UtX1 = ut : SokXtab1LViewResultat = lv
+            Case 2 : SokXtab2 = fx : Lab_SokX2 = lab : Text_SokX2 = sok : Text_SortX2 = sort : Text_UtX2 = ut : SokXtab2LViewResultat = lv
+            Case 3 : SokXtab3 = fx : Lab_SokX3 = lab : Text_SokX3 = sok : Text_SortX3 = sort : Text_UtX3 = ut : SokXtab3LViewResultat = lv
+            Case 4 : SokXtab4 = fx : Lab_SokX4 = lab : Text_SokX4 = sok : Text_SortX4 = sort : Text_UtX4 = ut : SokXtab4LViewResultat = lv
+            Case 5 : SokXtab5 = fx : Lab_SokX5 = lab : Text_SokX5 = sok : Text_SortX5 = sort : Text_UtX5 = ut : SokXtab5LViewResultat = lv
+            Case 6 : SokXtab6 = fx : Lab_SokX6 = lab : Text_SokX6 = sok : Text_SortX6 = sort : Text_UtX6 = ut : SokXtab6LViewResultat = lv
+            Case 7 : SokXtab7 = fx : Lab_SokX7 = lab : Text_SokX7 = sok : Text_SortX7 = sort : Text_UtX7 = ut : SokXtab7LViewResultat = lv
+            Case 8 : SokXtab8 = fx : Lab_SokX8 = lab : Text_SokX8 = sok : Text_SortX8 = sort : Text_UtX8 = ut : SokXtab8LViewResultat = lv
+            Case 9 : SokXtab9 = fx : Lab_SokX9 = lab : Text_SokX9 = sok : Text_SortX9 = sort : Text_UtX9 = ut : SokXtab9LViewResultat = lv
+        End Select
+        SokXForm_kontroller(f, Lab_SokX, Text_SokX, Text_SortX, Text_UtX)
+
+        If Not modal Then
+            f.Show()
+            f.Height = topp + f.Height - f.ClientRectangle.Height
+            f.Width = x + y + 2 * vSpac + f.Width - f.ClientRectangle.Width
+            Form_Oppna(f, AktuellPerson.Left + AktuellPerson.Width, 0, 0, 0)
+            lv.Left = x + y + 2 * vSpac
+            lv.Top = tStrip_SokXTab(nr).Height + 1
+            lv.Width = 2 * f.ClientRectangle.Width
+            lv.Height = f.ClientRectangle.Height - lv.Top
+            f.FormBorderStyle = FormBorderStyle.FixedSingle
+        Else
+            f.Height = topp + f.Height - f.ClientRectangle.Height
+            f.Width = x + y + 2 * vSpac + f.Width - f.ClientRectangle.Width
+            f.StartPosition = FormStartPosition.CenterScreen
+            f.FormBorderStyle = FormBorderStyle.FixedSingle
+            ' Returns when OK has filled the list and closed the dialog.
+            f.ShowDialog()
+        End If
 
     End Sub
 

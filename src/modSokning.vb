@@ -145,19 +145,6 @@ Partial Module modSokning
     Public SokMultiLViewResultat As ListView
 
 
-    Public SokFamLViewResultat As ListView
-    Public SokForLViewResultat As ListView
-    Public SokVigLViewResultat As ListView
-    Public SokFaddLViewResultat As ListView
-    Public SokBildLViewResultat As ListView
-    Public SokXtab2LViewResultat As ListView
-    Public SokXtab3LViewResultat As ListView
-    Public SokXtab4LViewResultat As ListView
-    Public SokXtab5LViewResultat As ListView
-    Public SokXtab6LViewResultat As ListView
-    Public SokXtab7LViewResultat As ListView
-    Public SokXtab8LViewResultat As ListView
-    Public SokXtab9LViewResultat As ListView
 
     Public SokSnabbLista1 As ListBox
     Public SokSnabbLista2 As ListBox
