@@ -4,15 +4,10 @@ Imports System.IO
 Public Class StartTests
     <Fact>
     Public Sub FirstStartCreatesDatabas1WithItsTablesAndShowsThePersonWindow()
+        Starta()
         Dim fil As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "databas1.ddb")
-        Hjalp.NyStart()
-        File.Delete(fil)
-        Dim huvud As MDIBranero = Global.QuataFen.My.MyProject.Forms.MDIBranero
-        huvud.Show()
-        Application.DoEvents()
-        Assert.True(File.Exists(fil))
-        Assert.Equal(Hjalp.Tabeller(fil).Count, 18)
-        Assert.True(IsFormOpen(AktuellPerson))
-        Assert.Equal(fil, DBName.Replace("\", "/"))
+        Assert.Equal(fil, StartDb.Replace("\", "/"))
+        Assert.Equal(18, Tabeller(fil).Count)
+        Assert.True(StartFönster)
     End Sub
 End Class
