@@ -135,7 +135,7 @@ Partial Module ModUtskrift
 
         On Error Resume Next
 
-        Help.ShowHelp(fHelp, HelpFile, HelpNavigator.Topic, "html\Skrivarinställning.htm")
+        Help.ShowHelp(fHelp, If(localhelp, HjalpFilLocal, HjalpFilWeb), HelpNavigator.Topic, "html\Skrivarinställning.htm")
     End Sub
 
     Private Sub Ppd_HelpButtonClicked(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles Ppd.HelpButtonClicked

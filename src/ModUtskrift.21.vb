@@ -35,7 +35,7 @@ Partial Module ModUtskrift
 
         Dim antGen As Integer
         If Hamta_Inst(tavla, "antled", "Install") <> "" Then antGen = CInt(Hamta_Inst(tavla, "antled", "Install"))
-        Dim numTyp As String = Hamta_Inst(tavla, "numtyp", "")
+        Dim numTyp As String = Hamta_Inst(tavla, "numtyp", "Install")
 
         Dim anfortext As String
         Dim anforlust As Boolean = (Hamta_Inst(tavla, "anforlust", "Install") = "True")

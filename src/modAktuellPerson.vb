@@ -769,15 +769,15 @@ Klart:
     End Sub
 
     ''' <summary>
-    ''' Returns the folder part including the final backslash: "C:\Data\slakt.ddb" gives "C:\Data\".
-    ''' Empty input returns "". The path must contain a backslash.
+    ''' Returns the folder part including the final separator: "C:\Data\slakt.ddb" gives "C:\Data\",
+    ''' "/home/a/slakt.ddb" gives "/home/a/". Empty input or a name without a folder returns "".
     ''' </summary>
     Public Function FilKatalog(ByVal fil As String) As String
         On Error Resume Next
         Dim temp_Str As String = ""
         If fil <> "" Then
             temp_Str = fil
-            While Right(temp_Str, 1) <> "\"
+            While InStr("\/", Right(temp_Str, 1)) = 0
                 temp_Str = Left(temp_Str, Len(temp_Str) - 1)
             End While
         End If

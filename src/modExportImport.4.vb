@@ -200,7 +200,7 @@ Partial Module modExportImport
             DBF = DBName
             ' This trims DBName back to its last backslash, so the undo file is looked for in the
             ' database's own folder.
-            While Right(DBF, 1) <> "\"
+            While InStr("\/", Right(DBF, 1)) = 0
                 DBF = Left(DBF, Len(DBF) - 1)
             End While
 

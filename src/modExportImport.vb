@@ -70,9 +70,9 @@ Partial Module modExportImport
 
         Dim Path As String = DBName
 
-        ' Cuts characters from the end until a backslash ends the path, giving the database
-        ' folder, e.g. "C:\Arkiv\bas.mdb" gives "C:\Arkiv\". DBName must contain a backslash.
-        Do Until Microsoft.VisualBasic.Right(Path, 1) = "\"
+        ' Cuts characters from the end until a backslash or slash ends the path, giving the
+        ' database folder, e.g. "C:\Arkiv\bas.mdb" gives "C:\Arkiv\" and "/a/bas.mdb" gives "/a/".
+        Do Until InStr("\/", Microsoft.VisualBasic.Right(Path, 1)) > 0
             Path = Microsoft.VisualBasic.Left(Path, Microsoft.VisualBasic.Len(Path) - 1)
         Loop
         Export.txtFilnamn.Text = Path & "ged1.ged"
@@ -123,7 +123,7 @@ Partial Module modExportImport
         Ladda_ExpImp_Knappar(pForm)
 
         Dim Path As String = DBName
-        Do Until Microsoft.VisualBasic.Right(Path, 1) = "\"
+        Do Until InStr("\/", Microsoft.VisualBasic.Right(Path, 1)) > 0
             Path = Microsoft.VisualBasic.Left(Path, Microsoft.VisualBasic.Len(Path) - 1)
         Loop
         Import.txtFilnamn.Text = Path & "ged1.ged"
@@ -273,7 +273,7 @@ Partial Module modExportImport
         GedRäknare_Nollställ()
         TabellNamn(DBName, cn)
         Dim Path As String = DBName
-        Do Until Microsoft.VisualBasic.Right(Path, 1) = "\"
+        Do Until InStr("\/", Microsoft.VisualBasic.Right(Path, 1)) > 0
             Path = Microsoft.VisualBasic.Left(Path, Microsoft.VisualBasic.Len(Path) - 1)
         Loop
         ExpGedFil = Path & TempFil
@@ -584,7 +584,7 @@ Partial Module modExportImport
 
         GedRäknare_Nollställ()
         Dim Path As String = DBName 'sedan skapas export-filen som välj ur primär kärnfil
-        Do Until Microsoft.VisualBasic.Right(Path, 1) = "\"
+        Do Until InStr("\/", Microsoft.VisualBasic.Right(Path, 1)) > 0
             Path = Microsoft.VisualBasic.Left(Path, Microsoft.VisualBasic.Len(Path) - 1)
         Loop
         If Dir(Path & AngraFil) <> "" Then My.Computer.FileSystem.DeleteFile(Path & AngraFil)
@@ -673,7 +673,7 @@ Partial Module modExportImport
         Dim pos As Integer = 0
 
         Do
-            pos = InStr(1, Fil_UtanSökväg, "\", CompareMethod.Text)
+            pos = InStr(1, Fil_UtanSökväg.Replace("/", "\"), "\", CompareMethod.Text)
             If pos > 0 Then
                 Fil_UtanSökväg = Mid(Fil_UtanSökväg, pos + 1)
             End If

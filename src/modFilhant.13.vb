@@ -447,7 +447,7 @@ Partial Module modFilhant
     If fNr = 10 Then
       Installning.txtFosterbarn.BackColor = gFarg(2)
       sFarg = gFarg(2)
-      Spara_Inst("Program", "FosterFarg", Hex(sFarg.A) & Hex(sFarg.R) & Hex(sFarg.G) & Hex(sFarg.B), "")
+      Spara_Inst("Program", "FargFoster", sFarg.Name, "")
       fosterbarnFarg = sFarg
     Else
       For i = 0 To 4

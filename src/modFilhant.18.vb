@@ -314,7 +314,7 @@ Partial Module modFilhant
             Katalog = DBName
             ' This strips characters back to the last "\", keeping it, so "C:\Arkiv\data.mdb"
             ' becomes "C:\Arkiv\".
-            While Microsoft.VisualBasic.Right(Katalog, 1) <> "\"
+            While InStr("\/", Microsoft.VisualBasic.Right(Katalog, 1)) = 0
                 Katalog = Microsoft.VisualBasic.Left(Katalog, Len(Katalog) - 1)
             End While
         Else

@@ -477,7 +477,7 @@ Partial Module modFilhant
 		' "C:\Arkiv\data.mdb" gives "C:\Arkiv\".
 		If DBName <> "" Then
 			Fmapp = DBName
-			Do While Right(Fmapp, 1) <> "\"
+			Do While InStr("\/", Right(Fmapp, 1)) = 0
 				Fmapp = Left(Fmapp, Len(Fmapp) - 1)
 			Loop
 		Else
@@ -510,7 +510,7 @@ Partial Module modFilhant
 		Dim dialog As New SaveFileDialog()
 		If DBName <> "" Then
 			Fmapp = DBName
-			Do While Right(Fmapp, 1) <> "\"
+			Do While InStr("\/", Right(Fmapp, 1)) = 0
 				Fmapp = Left(Fmapp, Len(Fmapp) - 1)
 			Loop
 		Else

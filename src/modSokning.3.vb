@@ -224,7 +224,7 @@ Partial Module modSokning
             Dim s As String = DBName
             ' Trims characters from the end until a backslash, leaving the folder with its
             ' backslash, as "X\Y\fil.ddb" gives "X\Y\".
-            While Microsoft.VisualBasic.Right(s, 1) <> "\"
+            While InStr("\/", Microsoft.VisualBasic.Right(s, 1)) = 0
                 s = Microsoft.VisualBasic.Left(s, Len(s) - 1)
             End While
             .Text = "Multisökning: " & s

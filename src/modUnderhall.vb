@@ -1038,7 +1038,7 @@ Err:
         If DBName <> "" Then
             s = DBName
             ' Strips the file name, leaving the folder with its trailing backslash.
-            Do While Right(s, 1) <> "\"
+            Do While InStr("\/", Right(s, 1)) = 0
                 s = Left(s, Len(s) - 1)
             Loop
         Else
