@@ -73,3 +73,47 @@ Public Module Hjalp
         Return Rader(fil, sql).Select(Function(r) r(0)).FirstOrDefault()
     End Function
 End Module
+
+''' <summary>Fixtures: a small family written straight into a database file, and the program's
+''' own menu items and buttons pressed as a user presses them.</summary>
+Public Module Fixtur
+    ''' <summary>Karl (1) and Anna (2) married in 1874, with the son Erik (3) and a note on Karl.</summary>
+    Public Sub Familj(fil As String)
+        Kör(fil, "INSERT INTO Personer (Personnr, Kön, Förnamn, Efternamn, Datum, Församling) VALUES " &
+            "(1, 'M', 'Karl', 'Berg', '1850-01-28', 'Uppsala'), (2, 'Q', 'Anna', 'Ström', '1852-03-10', 'Tierp'), " &
+            "(3, 'M', 'Erik', 'Berg', '1875-05-02', 'Uppsala')")
+        Kör(fil, "INSERT INTO Familjer (Personnr, Ordning, Familjenr) VALUES (1, 1, 1), (2, 1, 1)")
+        Kör(fil, "INSERT INTO Barn (Familjenr, Ordning, Personnr) VALUES (1, 1, 3)")
+        Kör(fil, "INSERT INTO Vigslar (Familjenr, Datum, Församling) VALUES (1, '1874-06-12', 'Uppsala')")
+        Kör(fil, "INSERT INTO Notis (Personnr, Ordning, TextFält) VALUES (1, 1, 'Snickare')")
+    End Sub
+
+    Public Sub Kör(fil As String, sql As String)
+        Using cn As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & fil.Replace("\", "/") & ";Version=3;Journal Mode=WAL")
+            cn.Open()
+            Using cmd As New Mono.Data.Sqlite.SqliteCommand(sql, cn)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>A new database holding the family, opened and showing person pn.</summary>
+    Public Function FamiljeDatabas(Optional pn As Long = 1) As String
+        Dim fil As String = NyDatabas()
+        Familj(fil)
+        VisaNyPerson(AktuellPerson, pn)
+        Return fil
+    End Function
+
+    ''' <summary>Raises a menu item's or button's MouseDown, as a press of that mouse button does.</summary>
+    Public Sub Tryck(item As ToolStripItem, Optional knapp As MouseButtons = MouseButtons.Left)
+        Dim m = GetType(ToolStripItem).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        m.Invoke(item, {New MouseEventArgs(knapp, 1, 0, 0, 0)})
+    End Sub
+
+    Public ReadOnly Property Huvud As MDIBranero
+        Get
+            Return Global.QuataFen.My.MyProject.Forms.MDIBranero
+        End Get
+    End Property
+End Module
