@@ -42,3 +42,79 @@ Public Class ArkivTests
         End Try
     End Sub
 End Class
+
+Public Class ArkivFilTests
+    <Fact>
+    Public Sub NewDatabaseChosenInTheDialogGetsItsTablesAndAnExistingNameIsRefused()
+        FamiljeDatabas()
+        Dim fil As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".ddb")
+        MedSvar(Sub() Huvud.NyDatabasMenu.PerformClick(), "fil:" & fil, "Yes")
+        Assert.Equal(fil, DBName)
+        Assert.Equal(18, Tabeller(fil).Count)
+        Dim senast As Date = File.GetLastWriteTime(fil)
+        MedSvar(Sub() Huvud.NyDatabasMenu.PerformClick(), "fil:" & fil, "Yes", "OK")
+        Assert.Equal(fil, DBName)
+        Assert.Equal(senast, File.GetLastWriteTime(fil))
+    End Sub
+
+    <Fact>
+    Public Sub TextImportAddsThePersonWithDatesPlacesAndTheSexOfTheFirstName()
+        Dim fil As String = NyDatabas()
+        TillbehörKopia()
+        Dim txt As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
+        File.WriteAllLines(txt, {"Person- och lokalhistoriskt forskarcentrum", "döda, i Uppsala", "post: 1",
+                                 "Lind, Ivar", "född 1820", "död 12/3 1890 i Tierp", "källa: Tierp F:1"},
+                           Text.Encoding.GetEncoding(28591))
+        skarp = True
+        Try
+            Ladda_ImportText(MouseButtons.Left)
+            ImportText.txtFilnamn.Text = txt
+            ImportText_OK()
+        Finally
+            skarp = False
+        End Try
+        Dim rad As Object() = Rader(fil, "SELECT Förnamn, Efternamn, Kön, DödFörsamling FROM Personer").Single()
+        Assert.Equal({"Ivar", "Lind", "M", "Tierp"}, rad.Select(Function(v) CStr(v)).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub PersonsFromAnotherDatabaseAreAddedRenumberedAndTempGedIsGone()
+        Dim annan As String = FamiljeDatabas()
+        Dim fil As String = FamiljeDatabas()
+        skarp = True
+        Try
+            Ladda_FrAnnan(MouseButtons.Left)
+            FrAnnan.txtFilnamn.Text = annan
+            FrAnnan.txtPersonnr.Text = "*"
+            FrAnnan.chkOmnumrering.Checked = False
+            FranAnnanBas_OK()
+        Finally
+            skarp = False
+        End Try
+        Assert.Equal(fil, DBName)
+        Assert.Equal(6L, CLng(Värde(fil, "SELECT COUNT(*) FROM Personer")))
+        Assert.Equal("Erik", Värde(fil, "SELECT p.Förnamn FROM Barn b JOIN Personer p ON p.Personnr = b.Personnr WHERE b.Personnr > 3"))
+        Assert.False(File.Exists(FilKatalog(annan) & "Temp.ged"))
+    End Sub
+
+    <Fact>
+    Public Sub TextWindowSavesToATxtFileAndReadsItBack()
+        FamiljeDatabas()
+        Dim txt As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".txt")
+        Ladda_Fritext(MouseButtons.Left)
+        FriTextText.Text = "Anteckning om gården"
+        MedSvar(Sub() Fritext_Spara(), "fil:" & txt)
+        Assert.Equal("Anteckning om gården", File.ReadAllText(txt))
+        FriTextText.Text = ""
+        MedSvar(Sub() FriText_Hamta(), "fil:" & txt)
+        Assert.Equal("Anteckning om gården", FriTextText.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ExitAnsweredNoKeepsTheProgramAndItsDatabase()
+        Dim fil As String = FamiljeDatabas()
+        MedSvar(Sub() Avslutaprog(MouseButtons.Left), "No")
+        Assert.Equal(fil, DBName)
+        Assert.True(IsFormOpen(AktuellPerson))
+    End Sub
+End Class

@@ -27,19 +27,32 @@ Public Module Hjalp
     Public Function NyDatabas(Optional namn As String = "test") As String
         Starta()
         Dim fil As String = Path.Combine(Path.GetTempPath(), namn & "_" & Guid.NewGuid().ToString("N") & ".ddb")
-        MedSvar("Yes", Sub() CreateDatabase_Tables(fil))
+        MedSvar(Sub() CreateDatabase_Tables(fil), "Yes")
         Application.DoEvents()
         Return fil
     End Function
 
-    ''' <summary>Runs gör and answers each message box it shows by clicking the button with the
-    ''' given text (Mono's own: Yes, No, OK, Cancel).</summary>
-    Public Sub MedSvar(knapp As String, gör As Action)
+    ''' <summary>Runs gör and answers the modal windows it opens: a file dialog gets the file of
+    ''' the first "fil:" answer and its Open or Save; a message box gets the first of the other
+    ''' answers that names one of its buttons (Mono's own: Yes, No, OK, Cancel). The click is
+    ''' posted, so a window it opens in turn is answered too.</summary>
+    Public Sub MedSvar(gör As Action, ParamArray svar() As String)
+        Dim filer As New Queue(Of String)(svar.Where(Function(x) x.StartsWith("fil:")).Select(Function(x) x.Substring(4)))
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                   Dim b As Button = f.Controls.OfType(Of Button).FirstOrDefault(Function(x) x.Text.Replace("&", "") = knapp)
-                                   If f.Modal AndAlso b IsNot Nothing Then b.PerformClick()
+                                   If Not f.Modal Then Continue For
+                                   Dim alla As List(Of Control) = Kontroller(f)
+                                   Dim namn As ComboBox = alla.OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
+                                   Dim knappar = alla.OfType(Of Button).ToList()
+                                   If namn IsNot Nothing AndAlso filer.Count > 0 Then
+                                       namn.Text = filer.Dequeue()
+                                       Dim ok As Button = knappar.First(Function(b) b.Text.Replace("&", "") = "Open" Or b.Text.Replace("&", "") = "Save")
+                                       f.BeginInvoke(New Action(AddressOf ok.PerformClick))
+                                   ElseIf namn Is Nothing Then
+                                       Dim b As Button = knappar.FirstOrDefault(Function(x) svar.Contains(x.Text.Replace("&", "")))
+                                       If b IsNot Nothing Then f.BeginInvoke(New Action(AddressOf b.PerformClick))
+                                   End If
                                Next
                            End Sub
         t.Start()
@@ -49,6 +62,15 @@ Public Module Hjalp
             t.Stop()
         End Try
     End Sub
+
+    Private Function Kontroller(c As Control) As List(Of Control)
+        Dim lista As New List(Of Control)
+        For Each k As Control In c.Controls
+            lista.Add(k)
+            lista.AddRange(Kontroller(k))
+        Next
+        Return lista
+    End Function
 
     Public Function Tabeller(fil As String) As List(Of String)
         Return Rader(fil, "SELECT name FROM sqlite_master WHERE type='table'").Select(Function(r) CStr(r(0))).ToList()
@@ -116,4 +138,14 @@ Public Module Fixtur
             Return Global.QuataFen.My.MyProject.Forms.MDIBranero
         End Get
     End Property
+End Module
+
+Public Module Tillbehor
+    ''' <summary>A copy of the accessory database the build makes, set as the program's Tillbh.</summary>
+    Public Function TillbehörKopia() As String
+        Dim fil As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".mdb")
+        File.Copy("QuataFen.mdb", fil)
+        Tillbh = fil
+        Return fil
+    End Function
 End Module
