@@ -22,7 +22,7 @@ Partial Module ModUtskrift
         If bildFil <> "" Then
             If Dir(bildFil) <> "" Then
                 ' A Bitmap made from a file keeps that file locked until it is disposed.
-                bm = New Bitmap(bildFil)
+                bm = New Bitmap(bildFil.Replace("\", "/"))
                 bildnamn = bildFil
             End If
         End If

@@ -202,7 +202,7 @@ Partial Module ModUtskrift
             'Gårdens bild
             If bildBool And i < antalGårdar Then
                 If gårdsBilder(i) <> "" Then
-                    utBild = New Bitmap(gårdsBilder(i))
+                    utBild = New Bitmap(gårdsBilder(i).Replace("\", "/"))
 
                     If utBild IsNot Nothing Then
                         ' The width keeps the aspect ratio. For example, an image 600 wide and 400
@@ -534,7 +534,7 @@ Partial Module ModUtskrift
                     RäknaRader(l3, i)
                     'BILD_Text Länk
                     If utBild(0) <> "" Then
-                        myPic = New Bitmap(utBild(0))
+                        myPic = New Bitmap(utBild(0).Replace("\", "/"))
                         bHojd = 70
                         If Hamta_Inst(AktTavla, "bildhojd", "Install") <> Nothing Then
                             bHojd = Hamta_Inst(AktTavla, "bildhojd", "Install")

@@ -1466,7 +1466,7 @@ Klart:
             Filnamn = Left(DBName, Len(DBName) - 3) & "png"
         End If
         If Filnamn <> "" AndAlso Dir(Filnamn) <> "" Then
-            MDIBranero.BackgroundImage = New Bitmap(Filnamn, True)
+            MDIBranero.BackgroundImage = New Bitmap(Filnamn.Replace("\", "/"), True)
         ElseIf Hamta_Inst("Program", "bakgrund") <> "" Then
             BakgrundTyp(Hamta_Inst("Program", "bakgrund"))
         End If

@@ -342,7 +342,7 @@ Module modBilder
         If (FilDialog.ShowDialog(BildFonster) = System.Windows.Forms.DialogResult.OK) Then
             Dim bildnamn As String = FilDialog.FileName
             ' The path is saved so the background can be set again later.
-            MDIBranero.BackgroundImage = New Bitmap(bildnamn, True)
+            MDIBranero.BackgroundImage = New Bitmap(bildnamn.Replace("\", "/"), True)
             Spara_Inst("Program", "bakgrund", bildnamn, "")
         End If
     End Sub
@@ -1348,7 +1348,7 @@ Module modBilder
 
         Dim newImage As Bitmap
         ' The Bitmap keeps the file open while it is shown.
-        newImage = New Bitmap(filKat & BildNamn, True)
+        newImage = New Bitmap((filKat & BildNamn).Replace("\", "/"), True)
         bild.Image = newImage
         bild.Tag = BildNamn
         Dim CmpWidth As Integer = bild.Width
@@ -1373,7 +1373,7 @@ Module modBilder
         bildnamn = Hämta_Bild(pn, bildnr, tb(9), cn)
         ' A missing file gives Nothing and the box stays empty.
         If Dir(bildnamn) <> "" Then
-            Hamta_Tumme = New Bitmap(bildnamn, True)
+            Hamta_Tumme = New Bitmap(bildnamn.Replace("\", "/"), True)
         End If
         If Not (Hamta_Tumme Is Nothing) Then
             bildRuta(bildnr - 1).Image = Hamta_Tumme
@@ -1489,10 +1489,10 @@ Module modBilder
                     s = ""
                 End If
                 Dim ss As String = bildCombo.Text
-                MDIBranero.BackgroundImage = New Bitmap(s & ss, True)
+                MDIBranero.BackgroundImage = New Bitmap((s & ss).Replace("\", "/"), True)
                 Spara_Inst("Program", "bakgrund", s & ss, "")
             Case Else
-                MDIBranero.BackgroundImage = New Bitmap(indata, True)
+                MDIBranero.BackgroundImage = New Bitmap(indata.Replace("\", "/"), True)
                 Spara_Inst("Program", "bakgrund", indata, "")
         End Select
     End Sub

@@ -113,7 +113,7 @@ Partial Module modHtml
                 FileUt.WriteLine("<TR><TD>")
 
                 If inBildFil(i) <> "" Then
-                    MyPic = New Bitmap(inBildFil(i))
+                    MyPic = New Bitmap(inBildFil(i).Replace("\", "/"))
                     ' Scales the width to the fixed height of 187 and keeps the aspect ratio. For
                     ' example, an 800x600 picture gives 187 / 600 * 800 = 249.
                     Bild_Bredd = CInt(Text_Bredd / MyPic.Height * MyPic.Width)
@@ -140,7 +140,7 @@ Partial Module modHtml
                     FileUt.WriteLine("<TD>")
 
                     If inBildFil(i + 1) <> "" Then
-                        MyPic = New Bitmap(inBildFil(i + 1))
+                        MyPic = New Bitmap((inBildFil(i + 1)).Replace("\", "/"))
                         Bild_Bredd = CInt(Text_Bredd / MyPic.Height * MyPic.Width)
                         Bildfilnamn = inBildFil(i + 1)
                         While InStr(1, Bildfilnamn.Replace("/", "\"), "\", CompareMethod.Text) <> 0

@@ -479,7 +479,7 @@ Partial Module ModUtskrift
             Dim filnamn As String = Utskrift_Bild
             ' The picture is stretched to sidVidd by sidHojd, ignoring its aspect ratio. If the
             ' file cannot be loaded, On Error Resume Next lets the page print without it.
-            Dim dBild As Image = New Bitmap(filnamn)
+            Dim dBild As Image = New Bitmap(filnamn.Replace("\", "/"))
             e.Graphics.DrawImage(dBild, 0, 0, sidVidd, sidHojd)
         End If
 

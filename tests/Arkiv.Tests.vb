@@ -118,3 +118,25 @@ Public Class ArkivFilTests
         Assert.True(IsFormOpen(AktuellPerson))
     End Sub
 End Class
+
+Public Class BildfonsterTests
+    <Fact>
+    Public Sub PictureWindowShowsAnImageOfAFolderAndADroppedImageBecomesTheBackground()
+        FamiljeDatabas()
+        Dim katalog As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        Dim jpg As String = Path.Combine(katalog, "gard.jpg")
+        Using b As New Bitmap(40, 30)
+            b.Save(jpg, Imaging.ImageFormat.Jpeg)
+        End Using
+        Ladda_BildFonster_Blank(MouseButtons.Left)
+        Dim forsta As String = BildFonster_Combo(katalog & "\")
+        Assert.Equal("gard.jpg", forsta)
+        BildFonster_Bild(katalog & "\", forsta)
+        Assert.Equal(40, bild.Image.Width)
+
+        Dim släpp = GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        släpp.Invoke(Huvud, {New DragEventArgs(New DataObject(DataFormats.FileDrop, {jpg}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Assert.Equal(40, Huvud.BackgroundImage.Width)
+        Assert.Equal(jpg, Hamta_Inst("Program", "bakgrund", ""))
+    End Sub
+End Class
