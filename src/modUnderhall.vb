@@ -1294,7 +1294,9 @@ Err:
                         CheckID = Math.Abs(CheckID)
                         Relation.lblTextKontroll.Text = tabell & " " & ParDir(i) & " " & CheckID
                         If Not FinnsITabell(tempTab, tabFalt, CheckID, cn) Then
-                            Call Data_Tabort(CheckID, tabell, cn)
+                            ' Barn (case 5) holds the person in its third field, which Data_Tabort_2 matches;
+                            ' Data_Tabort matches the first field, which holds the checked number elsewhere.
+                            If i = 5 Then Call Data_Tabort_2(CheckID, tabell, cn) Else Call Data_Tabort(CheckID, tabell, cn)
                             refdata += tabell & " " & ParDir(i) & " " & CheckID & vbCrLf
                             je2 += 1
                         End If
@@ -2246,9 +2248,9 @@ Err:
                         originalEnsta = ""
                     End If
                     ' The tail starts at k + Len(enastas). Example: search "son%" on "Sonja":
-                    ' enastas is "son", k is 1, 5 > 4, so the tail is "ja" and the new value is
+                    ' enastas is "son", k is 1, 5 >= 4, so the tail is "ja" and the new value is
                     ' nyText & "ja".
-                    If Len(strr) > k + Len(enastas) Then
+                    If Len(strr) >= k + Len(enastas) Then
                         slutEnsta = Mid(strr, k + Len(enastas))
                     Else
                         slutEnsta = ""
