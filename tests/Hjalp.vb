@@ -33,11 +33,13 @@ Public Module Hjalp
     End Function
 
     ''' <summary>Runs gör and answers the modal windows it opens: a file dialog gets the file of
-    ''' the first "fil:" answer and its Open or Save; a message box gets the first of the other
+    ''' the first "fil:" answer and its Open or Save, an input box the text of the first "text:"
+    ''' answer and its OK; a message box gets the first of the other
     ''' answers that names one of its buttons (Mono's own: Yes, No, OK, Cancel). The click is
     ''' posted, so a window it opens in turn is answered too.</summary>
     Public Sub MedSvar(gör As Action, ParamArray svar() As String)
         Dim filer As New Queue(Of String)(svar.Where(Function(x) x.StartsWith("fil:")).Select(Function(x) x.Substring(4)))
+        Dim texter As New Queue(Of String)(svar.Where(Function(x) x.StartsWith("text:")).Select(Function(x) x.Substring(5)))
         Dim t As New Timer With {.Interval = 50}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
@@ -48,6 +50,10 @@ Public Module Hjalp
                                    If namn IsNot Nothing AndAlso filer.Count > 0 Then
                                        namn.Text = filer.Dequeue()
                                        Dim ok As Button = knappar.First(Function(b) b.Text.Replace("&", "") = "Open" Or b.Text.Replace("&", "") = "Save")
+                                       f.BeginInvoke(New Action(AddressOf ok.PerformClick))
+                                   ElseIf namn Is Nothing AndAlso texter.Count > 0 AndAlso alla.OfType(Of TextBox).Any() Then
+                                       alla.OfType(Of TextBox).First().Text = texter.Dequeue()
+                                       Dim ok As Button = knappar.First(Function(b) b.Text = "OK")
                                        f.BeginInvoke(New Action(AddressOf ok.PerformClick))
                                    ElseIf namn Is Nothing Then
                                        Dim b As Button = knappar.FirstOrDefault(Function(x) svar.Contains(x.Text.Replace("&", "")))

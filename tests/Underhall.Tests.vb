@@ -132,3 +132,34 @@ Public Class UnderhallTests
         Assert.Equal("Greta Lind", DataBasInfo.Controls.OfType(Of TextBox).OrderBy(Function(t) t.Top).First().Text)
     End Sub
 End Class
+
+Public Class TabellTests
+    <Fact>
+    Public Sub AMissingStandardTableIsAddedAgainAndAnXTableIsDropped()
+        Dim fil As String = FamiljeDatabas()
+        Kör(fil, "DROP TABLE Antavla")
+        Underhall(False)
+        skarp = True
+        Try
+            TabellNamn(fil, Nothing)
+            MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:antavla")
+            Assert.Contains("Antavla", Tabeller(fil))
+            MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:soldat")
+            Assert.Contains("1:Soldat", Tabeller(fil))
+            MedSvar(Sub() Tabell_TaBort("Ta bort tabell"), "text:1")
+            Assert.DoesNotContain("1:Soldat", Tabeller(fil))
+        Finally
+            skarp = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub InLightAddTableOnlyShowsTheKeyPrompt()
+        Dim fil As String = FamiljeDatabas()
+        Kör(fil, "DROP TABLE Antavla")
+        Underhall(False)
+        MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:antavla")
+        Assert.DoesNotContain("Antavla", Tabeller(fil))
+        Assert.False(skarp)
+    End Sub
+End Class
