@@ -1,0 +1,72 @@
+''' <summary>Search: the search windows, their OK and a double-click on a hit.</summary>
+Public Class SokningTests
+    Private Shared Function Kolumn(lv As ListView, nr As Integer) As List(Of String)
+        Return lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(nr).Text).ToList()
+    End Function
+
+    Private Shared Sub Pro(gör As Action)
+        skarp = True
+        Try
+            gör()
+        Finally
+            skarp = False
+        End Try
+    End Sub
+
+    Private Shared Sub Dubbelklick(f As Form, lv As ListView, rad As Integer)
+        lv.Items(rad).Selected = True
+        ListView_DoubleClick(f, lv, MouseButtons.Left)
+    End Sub
+
+    <Fact>
+    Public Sub PersonSearchInLowerCaseFindsCapitalÅSortsAndGoesToThePerson()
+        Dim fil As String = FamiljeDatabas()
+        Kör(fil, "INSERT INTO Personer (Personnr, Kön, Förnamn, Efternamn) VALUES (4, 'Q', 'Åsa', 'Öberg'), (5, 'Q', 'Ärla', 'Berg')")
+        Ladda_Sokning(MouseButtons.Left)
+        Text_Sok(3).Text = "åsa"
+        OKSokning(Sokning)
+        Assert.Equal(1, SokningLViewResultat.Items.Count)
+        Dubbelklick(Sokning, SokningLViewResultat, 0)
+        Assert.Equal(4L, CLng(pRuta(0).Tag))
+        Form_Rensa(Sokning, MouseButtons.Right)
+        Text_Sok(4).Text = "%berg"
+        Text_Sort(3).Text = "1"
+        OKSokning(Sokning)
+        Assert.Equal({3L, 1L, 4L, 5L}, SokningListPnr.Take(4).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub FamilyParentMarriageTextGodparentAndPictureSearchesListTheirHits()
+        Dim fil As String = FamiljeDatabas()
+        Kör(fil, "INSERT INTO Faddrar (Personnr, Ordning, Fadder, TextFält) VALUES (3, 1, 2, '')")
+        Kör(fil, "INSERT INTO Bilder (Personnr, Ordning, Bildnamn, Bildtext) VALUES (3, 1, 'erik.jpg', 'Erik som barn')")
+        Pro(Sub()
+                Ladda_SokFamilj(MouseButtons.Left)
+                Text_SokFam(2).Text = "karl"
+                OKSokFam(SokFamilj)
+                Assert.Equal(1, SokFamLViewResultat.Items.Count)
+                Ladda_SokForalder(MouseButtons.Left)
+                Text_SokFor(7).Text = "erik"
+                OKSokForalder(SokForalder)
+                Assert.True(SokForLViewResultat.Items.Count >= 1)
+                Ladda_SokVigsel(MouseButtons.Left)
+                Text_SokVig(1).Text = "1874%"
+                OKSokVig(SokVigsel)
+                Assert.Equal({"M", "Q"}, Kolumn(SokVigLViewResultat, 4))
+                Ladda_SokText(MouseButtons.Left)
+                Text_SokText(0).Text = "snickare"
+                OKSokText(SokText)
+                Assert.Equal(1, SokTextLViewResultat.Items.Count)
+                Ladda_SokFadder(MouseButtons.Left)
+                Text_SokFadd(1).Text = "anna"
+                OKSokFadder(SokFadder)
+                Assert.Equal(1, SokFaddLViewResultat.Items.Count)
+                Ladda_SokBild(MouseButtons.Left)
+                Text_SokBild(1).Text = "erik%"
+                OKSokBild(SokBild)
+                Assert.Equal(1, SokBildLViewResultat.Items.Count)
+                Dubbelklick(SokBild, SokBildLViewResultat, 0)
+                Assert.Equal(3L, CLng(pRuta(0).Tag))
+            End Sub)
+    End Sub
+End Class
