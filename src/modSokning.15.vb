@@ -61,7 +61,7 @@ Partial Module modSokning
 
         SokInst = "Sokinst" & sokInstNr
 
-        SokOrt = "Software\Branero\Sokval\" & SokInst & "\"
+        SokOrt = Mid(NyckelDefault, Len("HKEY_CURRENT_USER\") + 1) & "Sokval\" & SokInst
         ' Deletion happens only on a right click, and only after the user confirms.
         If Musknapp = MouseButtons.Right Then
             If MsgBox("Ska inställningen tas bort:  " & SokInstMenu.Text, vbYesNo + vbQuestion, "Ta bort inställning") = vbYes Then
@@ -107,7 +107,7 @@ Partial Module modSokning
 
         SokInst = "Sokinst" & sokInstNr
 
-        SokOrt = "Software\Branero\Sokval\" & SokInst & "\"
+        SokOrt = Mid(NyckelDefault, Len("HKEY_CURRENT_USER\") + 1) & "Sokval\" & SokInst & "\"
         ' Registry.GetValue needs the full key name including the root hive. DeleteSubKey in
         ' Sokval_TaBort works relative to CurrentUser and so omits it.
         SokOrt = "HKEY_CURRENT_USER\" & SokOrt

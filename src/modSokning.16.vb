@@ -34,9 +34,9 @@ Partial Module modSokning
             If PosSlut > 0 Then PosStart = PosSlut
             If PosStart > 0 Then Si_NamnSdb = Trim(Mid(AktSokForm.Text, PosStart + 1))
             If Si_NamnSdb = "" Then Return
-            ' A form named "SokXtab3" gives SI = 3. That number picks the Tag label here and the
+            ' A form named "SokXTab3" gives SI = 3. That number picks the Tag label here and the
             ' toolbar row in tBtn_SokXTab(SI, 3) further down.
-            If Left(FormCheck, 7) = "SokXtab" Then
+            If Left(FormCheck, 7) = "SokXTab" Then
                 SI = CInt(Mid(FormCheck, 8))
                 Si_Plats = lbl_Tom_SokXTab(SI).Tag.ToString
             Else

@@ -70,3 +70,68 @@ Public Class SokningTests
             End Sub)
     End Sub
 End Class
+
+Public Class SokningMerTests
+    Private Shared Sub Pro(gör As Action)
+        skarp = True
+        Try
+            gör()
+        Finally
+            skarp = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MultiSearchListsTheHitsOfEachDatabaseInTheFolder()
+        Dim katalog As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
+        Dim a As String = IO.Path.Combine(katalog, "a.ddb"), b As String = IO.Path.Combine(katalog, "b.ddb")
+        NyDatabas()
+        For Each fil As String In {a, b}
+            MedSvar(Sub() CreateDatabase_Tables(fil), "Yes")
+            Familj(fil)
+        Next
+        VisaNyPerson(AktuellPerson, 1)
+        Pro(Sub()
+                Ladda_MultiSok(MouseButtons.Left)
+                For Each c As CheckBox In MultiSok.Controls.OfType(Of CheckBox)().Where(Function(x) x.Text.EndsWith(".ddb"))
+                    c.Checked = True
+                Next
+                Text_MSok(3).Text = "karl"
+                OKMultiSokning(MultiSok)
+            End Sub)
+        Dim träffar = SokMultiLViewResultat.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList()
+        Assert.Equal(2, träffar.Count)
+        Assert.StartsWith("1: ", träffar(0))
+        Assert.StartsWith("2: ", träffar(1))
+    End Sub
+
+    <Fact>
+    Public Sub StatisticsCountThePersonsOfTheDatabase()
+        FamiljeDatabas()
+        Dim text As String = ""
+        Pro(Sub()
+                Ladda_Statistik(MouseButtons.Left)
+                Statistik_Visa()
+                text = Statistik.Controls.OfType(Of TextBox).First().Text
+            End Sub)
+        Assert.Contains("3" & vbTab & "2" & vbTab & "1", text)
+    End Sub
+
+    <Fact>
+    Public Sub ASavedSearchReopensWithItsFieldsAndIsRemoved()
+        FamiljeDatabas()
+        Pro(Sub()
+                Ladda_Sokning(MouseButtons.Left)
+                Text_Sok(3).Text = "Karl"
+                Menyer_Sokval(Sokning, True)
+                MedSvar(Sub() Sokval_Spara(2, MouseButtons.Left), "text:Karlar")
+                Assert.Equal("Karlar", Huvud.Sokinst1.Text)
+                Sokning.Close()
+                Sokval_Oppna(1, MouseButtons.Left)
+                Assert.Equal("Karl", Text_Sok(3).Text)
+                MedSvar(Sub() Sokval_TaBort(Huvud.Sokinst1, 1, MouseButtons.Right), "Yes")
+                Assert.False(Huvud.Sokinst1.Visible)
+                Assert.Null(My.Computer.Registry.GetValue(NyckelDefault & "Sokval\Sokinst1", "Namn", Nothing))
+            End Sub)
+    End Sub
+End Class
