@@ -165,7 +165,9 @@ Partial Module ModUtskrift
         previewDialog.UseAntiAlias = True
         ' The toolbar is taken by its position in the dialog's controls. All the toolbar changes
         ' below depend on this cast.
-        Dim tStrip As ToolStrip = CType(previewDialog.Controls(1), ToolStrip)
+        Dim tStrip As ToolStrip = TryCast(previewDialog.Controls(1), ToolStrip)
+        ' Mono's dialog has an older ToolBar there, so the buttons get a strip of their own.
+        If tStrip Is Nothing Then tStrip = New ToolStrip : previewDialog.Controls.Add(tStrip)
         tStrip.Name = "tStrip_Utskrift"
         tStrip.AutoSize = False
         tStrip.Stretch = True

@@ -1,0 +1,41 @@
+Imports System.Drawing.Printing
+
+''' <summary>Charts: Tavla_Starta opens the preview of the current person's chart.</summary>
+Public Class TavlorTests
+    ''' <summary>Draws page 1 of the preview's document, as the preview does, and returns how many
+    ''' of its sampled pixels are dark.</summary>
+    Private Shared Function Sida() As Integer
+        Using bild As New Bitmap(850, 1100), g As Graphics = Graphics.FromImage(bild)
+            g.Clear(Color.White)
+            Dim början = GetType(PrintDocument).GetMethod("OnBeginPrint", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Dim rita = GetType(PrintDocument).GetMethod("OnPrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            början.Invoke(Ppd.Document, {New PrintEventArgs()})
+            rita.Invoke(Ppd.Document, {New PrintPageEventArgs(g, New Rectangle(50, 50, 750, 1000), New Rectangle(0, 0, 850, 1100), New PageSettings())})
+            Dim mörka As Integer
+            For x As Integer = 0 To bild.Width - 1 Step 3
+                For y As Integer = 0 To bild.Height - 1 Step 3
+                    If bild.GetPixel(x, y).GetBrightness() < 0.5 Then mörka += 1
+                Next
+            Next
+            Return mörka
+        End Using
+    End Function
+
+    ''' <summary>Opens chart tavla for the current person; a missing printer is answered OK.</summary>
+    Private Shared Function Visa(tavla As String) As Integer
+        Dim mörka As Integer
+        MedSvar(Sub()
+                    Tavla_Starta(tavla, MouseButtons.Left)
+                    Assert.True(IsFormOpen(Ppd))
+                    mörka = Sida()
+                End Sub, "OK")
+        Return mörka
+    End Function
+
+    <Fact>
+    Public Sub AncestorChartOfTheCurrentPersonIsDrawnFromTheRows()
+        FamiljeDatabas(3)
+        Assert.True(Visa(Antavla) > 100)
+        Assert.Equal({3L, 1L, 2L}, p_nr.Skip(1).Take(3).ToArray())
+    End Sub
+End Class
