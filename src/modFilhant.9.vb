@@ -136,6 +136,9 @@ Partial Module modFilhant
 	Public Sub Inmatning_Visa_Ny(personTyp As Integer, musKnapp As MouseButtons)
 		On Error Resume Next
 		If DBName = "" Then Exit Sub
+		' The placement below and OKInmatning read the caller from anropare, which the menus leave
+		' unset; the person number is taken from AktPers, so both follow the active person window.
+		anropare = AktPers
 		Dim apPn As Long, kandPn As Long, famNr As Long, nyTillagd As Long
 		Dim kandNr As Integer, meddtxt As String, körAlls As Boolean
 		Dim tilläggTxt As String = ""

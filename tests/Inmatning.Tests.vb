@@ -1,5 +1,14 @@
-''' <summary>Entry: Inmatning's windows and their OK.</summary>
+''' <summary>Entry: Inmatning's windows and their OK (OKForm, as the OK button calls it).</summary>
 Public Class InmatningTests
+    Private Shared Sub Pro(gör As Action)
+        skarp = True
+        Try
+            gör()
+        Finally
+            skarp = False
+        End Try
+    End Sub
+
     <Fact>
     Public Sub NewPersonIsWrittenToPersonerAndShown()
         Dim fil As String = NyDatabas()
@@ -7,7 +16,117 @@ Public Class InmatningTests
         Dim nr As String = Text_Inmat(0).Text
         Text_Inmat(3).Text = "Åsa"
         Text_Inmat(4).Text = "Berg"
-        OKInmatning(Inmatning, MouseButtons.Left)
+        OKForm(Inmatning, MouseButtons.Left)
         Assert.Equal("Åsa", Värde(fil, "SELECT Förnamn FROM Personer WHERE Personnr=" & nr))
+        Assert.Equal(CLng(nr), CLng(pRuta(0).Tag))
+    End Sub
+
+    <Fact>
+    Public Sub FatherSpouseAndSonAreLinkedInFamiljerAndBarn()
+        Dim fil As String = FamiljeDatabas(1)
+        Inmatning_Visa_Ny(1, MouseButtons.Left)
+        Dim far As Long = CLng(Text_Inmat(0).Text)
+        Text_Inmat(3).Text = "Per"
+        OKForm(Inmatning, MouseButtons.Left)
+        Dim farsFamilj As Object = Värde(fil, "SELECT Familjenr FROM Familjer WHERE Personnr = " & far)
+        Assert.Equal(1L, CLng(Värde(fil, "SELECT Personnr FROM Barn WHERE Familjenr = " & CLng(farsFamilj))))
+
+        VisaNyPerson(AktuellPerson, 3)
+        Inmatning_Visa_Ny(13, MouseButtons.Left)
+        Dim maka As Long = CLng(Text_Inmat(0).Text)
+        Text_Inmat(3).Text = "Maria"
+        OKForm(Inmatning, MouseButtons.Left)
+        Dim familj As Long = CLng(Värde(fil, "SELECT Familjenr FROM Familjer WHERE Personnr = 3"))
+        Assert.Equal(familj, CLng(Värde(fil, "SELECT Familjenr FROM Familjer WHERE Personnr = " & maka)))
+
+        VisaNyPerson(AktuellPerson, 3)
+        Inmatning_Visa_Ny(14, MouseButtons.Left)
+        Dim son As Long = CLng(Text_Inmat(0).Text)
+        Text_Inmat(3).Text = "Olof"
+        OKForm(Inmatning, MouseButtons.Left)
+        Assert.Equal(familj, CLng(Värde(fil, "SELECT Familjenr FROM Barn WHERE Personnr = " & son)))
+        VisaNyPerson(AktuellPerson, son)
+        Assert.Equal(3L, CLng(pRuta(1).Tag))
+        Assert.Equal(maka, CLng(pRuta(2).Tag))
+    End Sub
+
+    <Fact>
+    Public Sub AnEntryWithoutNumberOrWithATakenNumberWritesNothing()
+        Dim fil As String = FamiljeDatabas(1)
+        Inmatning_Visa_Ny(0, MouseButtons.Left)
+        Text_Inmat(3).Text = "Nils"
+        Text_Inmat(0).Text = "2"
+        MedSvar(Sub() OKForm(Inmatning, MouseButtons.Left), "OK")
+        Assert.Equal("Anna", Värde(fil, "SELECT Förnamn FROM Personer WHERE Personnr = 2"))
+        Text_Inmat(0).Text = ""
+        OKForm(Inmatning, MouseButtons.Left)
+        Assert.Equal(3L, CLng(Värde(fil, "SELECT COUNT(*) FROM Personer")))
+    End Sub
+
+    <Fact>
+    Public Sub MarriageDateParishAndTextAreStoredAndShownOnTheFamilyBox()
+        Dim fil As String = FamiljeDatabas(3)
+        Vigsel_Visa(1, 1, MouseButtons.Left)
+        Text_Vigsel(1).Text = "1874-06-14"
+        Text_Vigsel(2).Text = "Uppsala domkyrkoförsamling"
+        Text_Vigsel(antalVigFält).Text = "Vigda av kyrkoherden"
+        OKForm(Vigsel, MouseButtons.Left)
+        Assert.Equal("1874-06-14", Värde(fil, "SELECT Datum FROM Vigslar WHERE Familjenr = 1"))
+        Assert.Equal("Vigda av kyrkoherden", Värde(fil, "SELECT TextFält FROM Vigtext WHERE Familjenr = 1"))
+        VisaNyPerson(AktuellPerson, 3)
+        Assert.Contains("1874-06-14", vRuta(0).Text)
+    End Sub
+
+    <Fact>
+    Public Sub NotesRunningTextAndMemoAreStoredAndShownAgain()
+        Dim fil As String = FamiljeDatabas(1)
+        Ladda_Notis(1, MouseButtons.Left)
+        Assert.Equal("Snickare", Text_Notis(0).Text)
+        Text_Notis(1).Text = "Torpare"
+        OKForm(Notis, MouseButtons.Left)
+        Assert.Equal("Torpare", Värde(fil, "SELECT TextFält FROM Notis WHERE Personnr = 1 AND Ordning = 2"))
+        Assert.Equal("Torpare", Text_Notis(1).Text)
+        Ladda_LopText(1, MouseButtons.Left)
+        LopTextText.Text = "Född i Uppsala."
+        OKForm(LopText, MouseButtons.Left)
+        LopText.Close()
+        Ladda_LopText(1, MouseButtons.Left)
+        Assert.Equal("Född i Uppsala.", LopTextText.Text)
+        Pro(Sub()
+                Ladda_Memo(1, MouseButtons.Left)
+                MemoTextText.Text = "Kolla bouppteckningen."
+                OKForm(MemoText, MouseButtons.Left)
+            End Sub)
+        Assert.Equal("Kolla bouppteckningen.", Värde(fil, "SELECT TextFält FROM Memo WHERE Personnr = 1"))
+    End Sub
+
+    <Fact>
+    Public Sub MemoryNoteIsStoredInReftextAndShownAgain()
+        Dim fil As String = FamiljeDatabas(1)
+        MinnesAnt_Visa("Att göra", MouseButtons.Left)
+        Text_Reftext(1).Text = "Besök arkivet"
+        OKForm(RefTextInmat, MouseButtons.Left)
+        Assert.Equal("Besök arkivet", Värde(fil, "SELECT RefText FROM Reftext WHERE ID = 'Att göra'"))
+        RefTextInmat.Close()
+        MinnesAnt_Visa("Att göra", MouseButtons.Left)
+        Assert.Equal("Besök arkivet", Text_Reftext(1).Text)
+    End Sub
+
+    <Fact>
+    Public Sub XTableRowEnteredForThePersonIsStoredAndShownAgain()
+        Dim fil As String = FamiljeDatabas(1)
+        Underhall(False)
+        Pro(Sub()
+                MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:soldat")
+                Underhall(True)
+                VisaNyPerson(AktuellPerson, 1)
+                Ladda_XTabell_Prep(AktuellPerson, 1, MouseButtons.Left)
+                Text_XFält1(2).Text = "Upplands regemente"
+                OKForm(XTab1, MouseButtons.Left)
+                XTab1.Close()
+                Ladda_XTabell_Prep(AktuellPerson, 1, MouseButtons.Left)
+            End Sub)
+        Assert.Equal("Upplands regemente", Värde(fil, "SELECT Regemente FROM [1:Soldat] WHERE Personnr = 1"))
+        Assert.Equal("Upplands regemente", Text_XFält1(2).Text)
     End Sub
 End Class
