@@ -279,9 +279,11 @@ Module ModCreateDbase
             sFM = " ([ID] TEXT(" & sL2 & ") PRIMARY KEY,"
             sFM = sFM & "[RefWeb] TEXT(255))"
         ElseIf tabell = tb(16) Then '"Persweb" Then				'Utskr 13.1.14
-            sFM = " ([" & pf(0) & "] INTEGER PRIMARY KEY,"
+            ' Laid out as Bilder, since the web rows are written, read and exported by order number.
+            sFM = " ([" & pf(0) & "] INTEGER,"
+            sFM = sFM & "[Ordning] SHORT,"
             sFM = sFM & "[" & bf(2) & "] TEXT(255),"
-            sFM = sFM & "[" & bf(3) & "] TEXT(255))"
+            sFM = sFM & "[" & bf(3) & "] TEXT(255), PRIMARY KEY(" & pf(0) & ",Ordning))"
         ElseIf tabell = tb(17) Then '"RefGard" Then				' 21.3.15
             sFM = "([Gard] TEXT(255),"
             sFM = sFM & "[Ort] TEXT(255),"

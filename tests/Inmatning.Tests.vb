@@ -130,3 +130,104 @@ Public Class InmatningTests
         Assert.Equal("Upplands regemente", Text_XFält1(2).Text)
     End Sub
 End Class
+
+Public Class InmatningMerTests
+    Private Shared Sub Pro(gör As Action)
+        skarp = True
+        Try
+            gör()
+        Finally
+            skarp = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PicturesAreListedWithCaptionReorderedAndRemoved()
+        Dim fil As String = FamiljeDatabas(1)
+        Pro(Sub()
+                Ladda_BildTab(1, MouseButtons.Left)
+                Text_BildNamn(0).Text = "/tmp/gard.jpg"
+                Text_BildText(0).Text = "Gården"
+                Text_BildNamn(1).Text = "/tmp/kyrka.jpg"
+                OKForm(BildTab, MouseButtons.Left)
+                Assert.Equal("Gården", Värde(fil, "SELECT Bildtext FROM Bilder WHERE Personnr = 1 AND Ordning = 1"))
+                Assert.Equal("/tmp/kyrka.jpg", Text_BildNamn(1).Text)
+                Text_BildNamn(0).Text = "/tmp/kyrka.jpg"
+                Text_BildText(0).Text = ""
+                Text_BildNamn(1).Text = ""
+                OKForm(BildTab, MouseButtons.Left)
+            End Sub)
+        Assert.Equal({"/tmp/kyrka.jpg"}, Rader(fil, "SELECT Bildnamn FROM Bilder WHERE Personnr = 1").Select(Function(r) CStr(r(0))).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub WebAddressAndHeadingAreStoredInPerswebAndListed()
+        Dim fil As String = FamiljeDatabas(1)
+        Ladda_PersWeb(AktuellPerson, MouseButtons.Left)
+        Ladda_PersWebTabell(PersWebBild, MouseButtons.Left)
+        Text_PersWebNamn(0).Text = "https://sok.riksarkivet.se/"
+        Text_PersWebText(0).Text = "Riksarkivet"
+        OKForm(PersWebTabell, MouseButtons.Left)
+        Assert.Equal("Riksarkivet", Värde(fil, "SELECT Rubrik FROM Persweb WHERE Personnr = 1"))
+        Assert.Contains("https://sok.riksarkivet.se/", PersWebCombo.Items.Cast(Of Object).Select(Function(o) CStr(o)))
+    End Sub
+
+    <Fact>
+    Public Sub ASourceIsAddedListedAndEdited()
+        Dim fil As String = FamiljeDatabas(1)
+        Pro(Sub()
+                Ladda_ReferensText("", MouseButtons.Left)
+                Text_Referens(0).Text = "Uppsala domkyrkoförsamling C:12"
+                Text_Referens(1).Text = "Födde och döpte 1848-1852"
+                OKForm(ReferensInmat, MouseButtons.Left)
+                Ladda_ReferensLista(tb(12), MouseButtons.Left)
+                Assert.Contains("Uppsala domkyrkoförsamling C:12", ReferensListView.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                Ladda_ReferensText("Uppsala domkyrkoförsamling C:12", MouseButtons.Left)
+                Text_Referens(1).Text = "Födde och döpte 1848-1855"
+                OKForm(ReferensInmat, MouseButtons.Left)
+            End Sub)
+        Assert.Equal("Födde och döpte 1848-1855", Värde(fil, "SELECT Referens FROM Referens WHERE ID = 'Uppsala domkyrkoförsamling C:12'"))
+    End Sub
+
+    <Fact>
+    Public Sub UndoRemovesTheNewPerson()
+        Dim fil As String = FamiljeDatabas(1)
+        Inmatning_Visa_Ny(0, MouseButtons.Left)
+        Dim nr As Long = CLng(Text_Inmat(0).Text)
+        Text_Inmat(3).Text = "Tillfällig"
+        OKForm(Inmatning, MouseButtons.Left)
+        Assert.Equal(1L, CLng(Värde(fil, "SELECT COUNT(*) FROM Personer WHERE Personnr = " & nr)))
+        MedSvar(Sub() Ångra(), "Yes")
+        Assert.Equal(0L, CLng(Värde(fil, "SELECT COUNT(*) FROM Personer WHERE Personnr = " & nr)))
+    End Sub
+
+    <Fact>
+    Public Sub CopyOnThePersonWindowWritesKopieraGedAndTheClipboard()
+        Dim fil As String = FamiljeDatabas(1)
+        Export_Kopiering(1)
+        Dim ged As String = FilKatalog(fil) & "Kopiera.ged"
+        Assert.Contains("Karl/Berg/", IO.File.ReadAllText(ged.Replace("\", "/")))
+        Assert.EndsWith("Kopiera.ged", Clipboard.GetText())
+    End Sub
+
+    <Fact>
+    Public Sub CutCopyPasteAndSelectAllWorkOnTheActiveTextBox()
+        FamiljeDatabas(1)
+        Ladda_Notis(1, MouseButtons.Left)
+        Dim ruta As TextBox = Text_Notis(1)
+        Dim släpp = GetType(Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Notis.Activate()
+        Notis.ActiveControl = ruta
+        ruta.Text = "Torpare"
+        släpp.Invoke(ruta, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+        Huvud.SelectAllMenu.PerformClick()
+        Assert.Equal("Torpare", ruta.SelectedText)
+        släpp.Invoke(ruta, {New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+        Huvud.CopyMenu.PerformClick()
+        Huvud.CutMenu.PerformClick()
+        Assert.Equal("", ruta.Text)
+        Huvud.PasteMenu.PerformClick()
+        Huvud.PasteMenu.PerformClick()
+        Assert.Equal("TorpareTorpare", ruta.Text)
+    End Sub
+End Class
