@@ -89,3 +89,27 @@ Public Class DatahanteringTests
         Assert.Equal(1L, Antal(fil, "Barn WHERE Personnr = 3"))
     End Sub
 End Class
+
+Public Class DatahanteringMerTests
+    <Fact>
+    Public Sub SwappingTwoChildrenChangesTheirOrder()
+        Dim fil As String = FamiljeDatabas(1)
+        Kör(fil, "INSERT INTO Personer (Personnr, Kön, Förnamn, Efternamn) VALUES (4, 'Q', 'Brita', 'Berg')")
+        Kör(fil, "INSERT INTO Barn (Familjenr, Ordning, Personnr) VALUES (1, 2, 4)")
+        BytaPlats_Barn(1, 3, 4, 1, 2)
+        Assert.Equal({4L, 3L}, Rader(fil, "SELECT Personnr FROM Barn WHERE Familjenr = 1 ORDER BY Ordning").Select(Function(r) CLng(r(0))).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub AFosterChildIsMarkedInTheFamily()
+        Dim fil As String = FamiljeDatabas(1)
+        Kör(fil, "INSERT INTO Personer (Personnr, Kön, Förnamn, Efternamn) VALUES (4, 'Q', 'Brita', 'Lind')")
+        skarp = True
+        Try
+            Fosterbarn_OK(1, 4)
+        Finally
+            skarp = False
+        End Try
+        Assert.Equal(1L, CLng(Värde(fil, "SELECT COUNT(*) FROM Barn WHERE Familjenr = 1 AND Personnr = -4")))
+    End Sub
+End Class
