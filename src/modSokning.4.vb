@@ -5,7 +5,7 @@ Partial Module modSokning
         ' partly built.
         On Error Resume Next
         If DBName = "" Then Exit Sub
-        If pRuta(0).Tag Is Nothing Or pRuta(0).Tag = "" Then
+        If pRuta(0).Tag Is Nothing Or pRuta(0).Tag Is "" Then
             Exit Sub
         End If
         ' A right click closes an open window and a left click brings it forward; other buttons do
@@ -420,7 +420,7 @@ Partial Module modSokning
         On Error Resume Next
         On Error Resume Next
         If DBName = "" Then Exit Sub
-        If pRuta(0).Tag Is Nothing Or pRuta(0).Tag = "" Then
+        If pRuta(0).Tag Is Nothing Or pRuta(0).Tag Is "" Then
             Exit Sub
         End If
         ' Same toggle as Sortering, except that a left click first clears the open copy through

@@ -27,7 +27,7 @@ Public Module Hjalp
     Public Function NyDatabas(Optional namn As String = "test") As String
         Starta()
         Dim fil As String = Path.Combine(Path.GetTempPath(), namn & "_" & Guid.NewGuid().ToString("N") & ".ddb")
-        MedSvar(Sub() CreateDatabase_Tables(fil), "Yes")
+        MedSvar(Sub() CreateDatabase_Tables(fil), "Yes", "OK")
         Application.DoEvents()
         Return fil
     End Function

@@ -135,3 +135,41 @@ Public Class SokningMerTests
             End Sub)
     End Sub
 End Class
+
+Public Class SorteringRelationTests
+    <Fact>
+    Public Sub SortedListOpensThePreviewWithTheChosenPersons()
+        FamiljeDatabas(1)
+        skarp = True
+        Try
+            MedSvar(Sub()
+                        Ladda_Sortering(MouseButtons.Left)
+                        Text_SSok(4).Text = "berg"
+                        Sortering_Starta()
+                    End Sub, "OK")
+        Finally
+            skarp = False
+        End Try
+        Assert.True(IsFormOpen(Ppd))
+        Dim rader = ModUtskrift.m.Where(Function(r) r IsNot Nothing).ToList()
+        Assert.Contains(rader, Function(r) r.Contains("Karl"))
+        Assert.DoesNotContain(rader, Function(r) r.Contains("Anna"))
+    End Sub
+
+    <Fact>
+    Public Sub RelationSearchFindsTheCommonAncestorAndShowsItsChart()
+        Dim fil As String = FamiljeDatabas(3)
+        Kör(fil, "INSERT INTO Personer (Personnr, Kön, Förnamn, Efternamn) VALUES (4, 'Q', 'Brita', 'Berg')")
+        Kör(fil, "INSERT INTO Barn (Familjenr, Ordning, Personnr) VALUES (1, 2, 4)")
+        skarp = True
+        Try
+            Ladda_Relation(10, "Sök relation", MouseButtons.Left)
+            Relation.txtPerson2.Text = "4"
+            MedSvar(Sub() Relation_OK(Relation, MouseButtons.Left), "OK")
+        Finally
+            skarp = False
+        End Try
+        Assert.True(IsFormOpen(Ppd))
+        Assert.Contains("Karl Berg", Ppd.Text)
+    End Sub
+End Class
