@@ -155,3 +155,19 @@ Public Module Tillbehor
         Return fil
     End Function
 End Module
+
+Public Module Anslutningar
+    ''' <summary>An open connection of the program's own OleDb to the open database. The test
+    ''' project also sees System.Data's OleDb, so the type is taken from the program.</summary>
+    Public Function Anslutning() As Object
+        Dim typ As Type = GetType(MDIBranero).Assembly.GetType("System.Data.OleDb.OleDbConnection")
+        Dim cn As Object = Activator.CreateInstance(typ, ConnString(""))
+        cn.Open()
+        Return cn
+    End Function
+
+    Public Function Läsare(cn As Object, sql As String) As Object
+        Dim typ As Type = GetType(MDIBranero).Assembly.GetType("System.Data.OleDb.OleDbCommand")
+        Return Activator.CreateInstance(typ, sql, cn).ExecuteReader()
+    End Function
+End Module
