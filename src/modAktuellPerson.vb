@@ -292,7 +292,7 @@ Module modAktuellPerson
         SenasteFem_Visa(SenasteFem)
 
         'Kolla om vi skall öppna en databas
-        If Dir(SenasteFem(0)) <> "" Then
+        If SenasteFem(0) <> "" AndAlso Dir(SenasteFem(0)) <> "" Then
             ' This runs after the command-line loop. If the most recent database file still
             ' exists, it replaces a .ddb named on the command line.
             DBName = SenasteFem(0)
