@@ -27,8 +27,11 @@ Public Module Hjalp
     Public Function NyDatabas(Optional namn As String = "test") As String
         Starta()
         Dim fil As String = Path.Combine(Path.GetTempPath(), namn & "_" & Guid.NewGuid().ToString("N") & ".ddb")
-        MedSvar(Sub() CreateDatabase_Tables(fil), "Yes", "OK")
-        Application.DoEvents()
+        ' A print preview left open by an earlier test may say that no printer is installed.
+        MedSvar(Sub()
+                    CreateDatabase_Tables(fil)
+                    Application.DoEvents()
+                End Sub, "Yes", "OK")
         Return fil
     End Function
 
