@@ -13,6 +13,12 @@ Public Class ArkivTests
         Assert.Equal(3L, CLng(pRuta(0).Tag))
         Assert.Equal(FilKatalog(fil), Path.GetDirectoryName(fil) & "/")
         Assert.Equal("C:\Data\", FilKatalog("C:\Data\slakt.ddb"))
+        Dim annan As String = FamiljeDatabas(2)
+        OppnaDatabas(fil)
+        Dim släpp = GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        MedSvar(Sub() släpp.Invoke(Huvud, {New DragEventArgs(New DataObject(DataFormats.FileDrop, {annan}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)}), "Yes")
+        Assert.Equal(annan, DBName)
+        Assert.Equal(2L, CLng(pRuta(0).Tag))
     End Sub
 
     <Fact>
