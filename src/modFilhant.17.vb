@@ -102,8 +102,9 @@ Partial Module modFilhant
             If f Is SkapaXTabell Then
                 SkapaTabell_X(DBName, Text_skapaX(0).Text, Text_skapaX(0).Tag, cn1)
             ElseIf f Is Notis Then
-                OKNotis(f, cn1)
+                ' Cleared first: OKNotis closes the window, and its LostFocus would save again.
                 sparaNotiser = False
+                OKNotis(f, cn1)
             Else
                 OKAnteckningar(f, cn1)
                 If f Is LopText Then
