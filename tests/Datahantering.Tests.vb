@@ -2,15 +2,6 @@ Imports System.IO
 
 ''' <summary>Data management: FrmRelation opened by Ladda_Relation and its OK, Relation_OK.</summary>
 Public Class DatahanteringTests
-    Private Shared Sub Pro(gör As Action)
-        skarp = True
-        Try
-            gör()
-        Finally
-            skarp = False
-        End Try
-    End Sub
-
     Private Shared Function Antal(fil As String, sql As String) As Long
         Return CLng(Värde(fil, "SELECT COUNT(*) FROM " & sql))
     End Function

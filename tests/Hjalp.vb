@@ -136,6 +136,17 @@ Public Module Fixtur
         Return fil
     End Function
 
+    ''' <summary>Runs gör as Pro: the test itself sets skarp, which the licence check sets in a
+    ''' registered copy, and clears it afterwards.</summary>
+    Public Sub Pro(gör As Action)
+        skarp = True
+        Try
+            gör()
+        Finally
+            skarp = False
+        End Try
+    End Sub
+
     ''' <summary>Raises a menu item's or button's MouseDown, as a press of that mouse button does.</summary>
     Public Sub Tryck(item As ToolStripItem, Optional knapp As MouseButtons = MouseButtons.Left)
         Dim m = GetType(ToolStripItem).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)

@@ -1,14 +1,5 @@
 ''' <summary>Entry: Inmatning's windows and their OK (OKForm, as the OK button calls it).</summary>
 Public Class InmatningTests
-    Private Shared Sub Pro(gör As Action)
-        skarp = True
-        Try
-            gör()
-        Finally
-            skarp = False
-        End Try
-    End Sub
-
     <Fact>
     Public Sub NewPersonIsWrittenToPersonerAndShown()
         Dim fil As String = NyDatabas()
@@ -132,15 +123,6 @@ Public Class InmatningTests
 End Class
 
 Public Class InmatningMerTests
-    Private Shared Sub Pro(gör As Action)
-        skarp = True
-        Try
-            gör()
-        Finally
-            skarp = False
-        End Try
-    End Sub
-
     <Fact>
     Public Sub PicturesAreListedWithCaptionReorderedAndRemoved()
         Dim fil As String = FamiljeDatabas(1)

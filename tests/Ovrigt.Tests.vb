@@ -2,15 +2,6 @@ Imports System.IO
 
 ''' <summary>Charts on screen, ancestor line, HTML, settings, help and the person window's keys.</summary>
 Public Class OvrigtTests
-    Private Shared Sub Pro(gör As Action)
-        skarp = True
-        Try
-            gör()
-        Finally
-            skarp = False
-        End Try
-    End Sub
-
     <Fact>
     Public Sub AncestorLineFillsAntavlaWithTheCurrentPersonsAncestors()
         Dim fil As String = FamiljeDatabas(3)

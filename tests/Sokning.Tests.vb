@@ -4,15 +4,6 @@ Public Class SokningTests
         Return lv.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(nr).Text).ToList()
     End Function
 
-    Private Shared Sub Pro(gör As Action)
-        skarp = True
-        Try
-            gör()
-        Finally
-            skarp = False
-        End Try
-    End Sub
-
     Private Shared Sub Dubbelklick(f As Form, lv As ListView, rad As Integer)
         lv.Items(rad).Selected = True
         ListView_DoubleClick(f, lv, MouseButtons.Left)
@@ -72,15 +63,6 @@ Public Class SokningTests
 End Class
 
 Public Class SokningMerTests
-    Private Shared Sub Pro(gör As Action)
-        skarp = True
-        Try
-            gör()
-        Finally
-            skarp = False
-        End Try
-    End Sub
-
     <Fact>
     Public Sub MultiSearchListsTheHitsOfEachDatabaseInTheFolder()
         Dim katalog As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
