@@ -38,4 +38,21 @@ Public Class TavlorTests
         Assert.True(Visa(Antavla) > 100)
         Assert.Equal({3L, 1L, 2L}, p_nr.Skip(1).Take(3).ToArray())
     End Sub
+
+    <Fact>
+    Public Sub ThePreviewsListSwitchesChartAndChartSettingsAreSaved()
+        FamiljeDatabas(3)
+        MedSvar(Sub()
+                    Tavla_Starta(Antavla, MouseButtons.Left)
+                    UtskriftComboBox.SelectedItem = Ansedel
+                End Sub, "OK")
+        Assert.Equal(Ansedel, CStr(Ppd.Tag))
+        Pro(Sub()
+                Installningar_Tavla_Ladda(Antavla, MouseButtons.Left)
+                InstallTavla.ComboNumtyp.Text = "Med nr"
+                OKForm(InstallTavla, MouseButtons.Left)
+            End Sub)
+        Assert.Equal("Med nr", Hamta_Inst(Antavla, "numtyp", "Install"))
+        Ppd.Close()
+    End Sub
 End Class
