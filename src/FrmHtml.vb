@@ -19,7 +19,7 @@ Public Class FrmHtml
             lblPnr.Visible = True
             txtPnr.Visible = True
             Dim pnr As Long
-            pnr = Htmlspec.txtPnr.Text
+            pnr = Val(Htmlspec.txtPnr.Text)
             Dim Filnamn As String
             Filnamn = "Antabell_Index.html"
             txtFilnamn.Text = HtmlArkiv & Filnamn
@@ -31,7 +31,7 @@ Public Class FrmHtml
             lblPnr.Visible = True
             txtPnr.Visible = True
             Dim pnr As Long
-            pnr = Htmlspec.txtPnr.Text
+            pnr = Val(Htmlspec.txtPnr.Text)
             Dim Filnamn As String
             Filnamn = "Stamtabell_Index.html"
             txtFilnamn.Text = HtmlArkiv & Filnamn
@@ -46,7 +46,7 @@ Public Class FrmHtml
             lblPnr.Visible = False
             txtPnr.Visible = False
             Dim pnr As Long
-            pnr = Htmlspec.txtPnr.Text
+            pnr = Val(Htmlspec.txtPnr.Text)
             Dim Filnamn As String
             Filnamn = "Index.html"
             txtFilnamn.Text = HtmlArkiv & Filnamn

@@ -321,7 +321,7 @@ Module modBilder
             End While
 
             BildFonster_Combo(filkat)
-            BildFonster_Bild("", bildnamn)
+            BildFonster_Bild(filkat, Mid(bildnamn, Len(filkat) + 1))
         End If
     End Sub
     Public Sub VäljBakgrundsBild()

@@ -158,39 +158,39 @@ Partial Module modFilhant
                         ' lbl_Tom label has a non-empty Tag.
                         Dim sokval As Integer = 2
                         If Frm Is Sokning Then
-                            If lbl_Tom_Sokning.Tag.ToString <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
+                            If CStr(lbl_Tom_Sokning.Tag) <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
                                 sokval = 1
                             End If
                         ElseIf Frm Is SokFamilj Then
-                            If lbl_Tom_SokFam.Tag.ToString <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
+                            If CStr(lbl_Tom_SokFam.Tag) <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
                                 sokval = 1
                             End If
                         ElseIf Frm Is SokForalder Then
-                            If lbl_Tom_SokForald.Tag.ToString <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
+                            If CStr(lbl_Tom_SokForald.Tag) <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
                                 sokval = 1
                             End If
                         ElseIf Frm Is SokVigsel Then
-                            If lbl_Tom_SokVig.Tag.ToString <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
+                            If CStr(lbl_Tom_SokVig.Tag) <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
                                 sokval = 1
                             End If
                         ElseIf Frm Is SokText Then
-                            If lbl_Tom_SokText.Tag.ToString <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
+                            If CStr(lbl_Tom_SokText.Tag) <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
                                 sokval = 1
                             End If
                         ElseIf Frm Is SokFadder Then
-                            If lbl_Tom_SokFadder.Tag.ToString <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
+                            If CStr(lbl_Tom_SokFadder.Tag) <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
                                 sokval = 1
                             End If
                         ElseIf Frm Is SokBild Then
-                            If lbl_Tom_SokBild.Tag.ToString <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
+                            If CStr(lbl_Tom_SokBild.Tag) <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
                                 sokval = 1
                             End If
                         ElseIf Frm Is Sortering Then
-                            If lbl_Tom_SokSort.Tag.ToString <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
+                            If CStr(lbl_Tom_SokSort.Tag) <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
                                 sokval = 1
                             End If
                         ElseIf Frm Is MultiSok Then
-                            If lbl_Tom_SokMulti.Tag.ToString <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
+                            If CStr(lbl_Tom_SokMulti.Tag) <> "" And e.Button = Windows.Forms.MouseButtons.Left Then
                                 sokval = 1
                             End If
                         End If

@@ -975,7 +975,7 @@ Partial Module modFilhant
         ' as notes 3, 4 and 5.
         If p2 > 0 Then
             Dim i As Integer
-            For i = p1 To (p1 + p2)
+            For i = p1 + 1 To (p1 + p2)
                 tomRad = infS2(i - p1 - 1)
                 SättInSjälvaNotisen(pn1, i, tomRad, cn)
             Next

@@ -393,14 +393,14 @@ Partial Module modHtml
         End If
         If tavla = Personfil Or tavla = Ortfil Then
             FileUt.WriteLine("<TABLE><TR>")
-            If tavla <> Ortfil And Htmlspec.chkOrter.Checked = True Then FileUt.WriteLine("<TD><A HREF='Ortlista.html' target='vanster'>Orter</A></TD>")
-            If tavla <> Personfil And Htmlspec.chkPersoner.Checked = True Then FileUt.WriteLine("<TD><A HREF='Personlista.html' " &
+            If tavla <> Ortfil And Htmlspec.chkOrter.Checked = True Then FileUt.WriteLine("<TD><A HREF='ortlista.html' target='vanster'>Orter</A></TD>")
+            If tavla <> Personfil And Htmlspec.chkPersoner.Checked = True Then FileUt.WriteLine("<TD><A HREF='personlista.html' " &
                              "target='vanster'>Personer</A></TD>")
             Dim mRubrik As String = "Index.html"
             ' The Start link uses one of three index file names depending on the selected option.
             If Htmlspec.RadioButton2.Checked Then mRubrik = "Antabell_" & mRubrik
             If Htmlspec.RadioButton3.Checked Then mRubrik = "Stamtabell_" & mRubrik
-            FileUt.WriteLine("<TD STYLE='text-align:right'><A HREF='" & mRubrik & "' " &
+            FileUt.WriteLine("<TD STYLE='text-align:right'><A HREF='" & LCase(mRubrik) & "' " &
                              "TARGET='_top'>Start</A></TD>")
             FileUt.WriteLine("</TR></TABLE>")
         End If

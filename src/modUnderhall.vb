@@ -518,7 +518,7 @@ Err:
         ElseIf svar <> "" And (kol < 9) Then
             Dim kommapos As Integer = InStr(svar, ",", CompareMethod.Binary)
             If kommapos > 0 Then
-                nyTabNr = CInt(svar)
+                nyTabNr = CInt(Left(svar, kommapos - 1))
                 nyTypNr = CInt(Mid(svar, kommapos + 1))
             End If
             If nyTabNr = 0 Then
@@ -839,6 +839,7 @@ Err:
         Dim tabell As String = Mid(AnaGrid.Text, 9)
         AnaGrid.Validate()
         ' Every finished cell edit is written to the database at once.
+        AnaDbGrid.CurrentRow.DataBoundItem.EndEdit()
         myDA.Update(myDataSet.Tables(tabell))
         myDataSet.AcceptChanges()
     End Sub

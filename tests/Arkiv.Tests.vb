@@ -139,6 +139,12 @@ Public Class BildfonsterTests
         Assert.Equal("gard.jpg", forsta)
         BildFonster_Bild(katalog & "\", forsta)
         Assert.Equal(40, bild.Image.Width)
+        MedSvar(AddressOf BildFonster_VisaBild, "fil:" & jpg)
+        Dim knapp As ToolStripItem = BildFonster.Controls.OfType(Of ToolStrip).First().Items("Bildfönster_Bakgrund")
+        ToolStripButton_MouseDown(knapp, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Assert.Equal(jpg, Hamta_Inst("Program", "bakgrund", ""))
+        ToolStripButton_MouseDown(knapp, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
+        Assert.Null(Huvud.BackgroundImage)
 
         Dim släpp = GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         släpp.Invoke(Huvud, {New DragEventArgs(New DataObject(DataFormats.FileDrop, {jpg}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})

@@ -76,7 +76,7 @@ Public Class DatahanteringTests
             End Sub)
         Assert.Equal(0L, Antal(fil, "Personer WHERE Personnr = 4"))
         Assert.Equal("1930-02-01", Värde(fil, "SELECT DödDatum FROM Personer WHERE Personnr = 3"))
-        Assert.Equal(1L, Antal(fil, "Notis WHERE Personnr = 3 AND TextFält = 'Smed'"))
+        Assert.Equal("Smed", Värde(fil, "SELECT group_concat(TextFält) FROM Notis WHERE Personnr = 3"))
         Assert.Equal(1L, Antal(fil, "Barn WHERE Personnr = 3"))
     End Sub
 End Class

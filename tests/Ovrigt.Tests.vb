@@ -31,6 +31,22 @@ Public Class OvrigtTests
     End Sub
 
     <Fact>
+    Public Sub HtmlSiteOfAnAncestorTableIsWrittenAndItsListsLinkEachOther()
+        FamiljeDatabas(3)
+        Dim katalog As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName & "/"
+        Pro(Sub()
+                Ladda_Html(MouseButtons.Left)
+                Htmlspec.txtPnr.Text = ""
+                Htmlspec.RadioButton2.Checked = True
+                Htmlspec.txtFilnamn.Text = katalog & "Antabell_Index.html"
+                OK_Html(Htmlspec, MouseButtons.Left)
+            End Sub)
+        Dim länkar = Text.RegularExpressions.Regex.Matches(File.ReadAllText(katalog & "ortlista.html"), "HREF='([^']+\.html)'").Cast(Of Text.RegularExpressions.Match).Select(Function(m) m.Groups(1).Value).ToList()
+        Assert.Contains("personlista.html", länkar)
+        Assert.All(länkar, Sub(l) Assert.True(File.Exists(katalog & l), l))
+    End Sub
+
+    <Fact>
     Public Sub SettingsChangedAreSavedAndAFosterColourResetIsReadBack()
         FamiljeDatabas(1)
         Pro(Sub()

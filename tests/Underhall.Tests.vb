@@ -33,8 +33,8 @@ Public Class UnderhallTests
         Dim fil As String = Underhåll()
         UnderHFalt_Grid("Personer")
         Dim grid As DataGridView = AnaGrid.Controls.OfType(Of DataGridView).First()
-        Dim rad As DataRow = myDataSet.Tables("Personer").Rows(0)
-        rad("Förnamn") = "Carl"
+        grid.CurrentCell = grid.Rows(0).Cells("Förnamn")
+        grid.CurrentCell.Value = "Carl"
         Dim slut = GetType(DataGridView).GetMethod("OnCellEndEdit", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         slut.Invoke(grid, {New DataGridViewCellEventArgs(3, 0)})
         Assert.Equal("Carl", Värde(fil, "SELECT Förnamn FROM Personer WHERE Personnr = 1"))
@@ -139,18 +139,17 @@ Public Class TabellTests
         Dim fil As String = FamiljeDatabas()
         Kör(fil, "DROP TABLE Antavla")
         Underhall(False)
-        skarp = True
-        Try
-            TabellNamn(fil, Nothing)
-            MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:antavla")
-            Assert.Contains("Antavla", Tabeller(fil))
-            MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:soldat")
-            Assert.Contains("1:Soldat", Tabeller(fil))
-            MedSvar(Sub() Tabell_TaBort("Ta bort tabell"), "text:1")
-            Assert.DoesNotContain("1:Soldat", Tabeller(fil))
-        Finally
-            skarp = False
-        End Try
+        Pro(Sub()
+                TabellNamn(fil, Nothing)
+                MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:antavla")
+                Assert.Contains("Antavla", Tabeller(fil))
+                MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:soldat")
+                Assert.Contains("1:Soldat", Tabeller(fil))
+                MedSvar(Sub() Tabell_TaBort("Ta bort tabell"), "text:1")
+                Assert.DoesNotContain("1:Soldat", Tabeller(fil))
+                MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:6, 2", "OK")
+                Assert.Equal(9, SkapaXTabell.Controls.OfType(Of TextBox).Count())
+            End Sub)
     End Sub
 
     <Fact>
