@@ -645,7 +645,7 @@ Partial Module ModUtskrift
                 For k = 0 To UBound(utBild)
                     Bildnamn = utBild(k)
                     ' Drops everything up to the last backslash, so only the file name is printed.
-                    While InStr(1, Bildnamn.Replace("/", "\"), "\", CompareMethod.Text) <> 0
+                    While InStr(1, Replace(Bildnamn, "/", "\"), "\", CompareMethod.Text) <> 0
                         Bildnamn = Mid(Bildnamn, 2)
                     End While
                     RäknaRader(TavleRad(0, 0, Bildnamn, cBas2, 0), i)

@@ -1337,7 +1337,7 @@ Module modBilder
         'Visa bilden
         On Error Resume Next
         BildNamn = Trim(BildNamn)
-        If InStr(1, filKat.Replace("/", "\"), "\", CompareMethod.Text) = 0 Then 'Om ingen sökväg så körs Dir längre fram och BildNamn måste vara definerad
+        If InStr(1, Replace(filKat, "/", "\"), "\", CompareMethod.Text) = 0 Then 'Om ingen sökväg så körs Dir längre fram och BildNamn måste vara definerad
             filKat = ""
         End If
         Dim filnamn As String
@@ -1459,7 +1459,7 @@ Module modBilder
         If musknapp = MouseButtons.Left Then
             Dim s As String = BildFonster.Text
             ' A title without "\" is not a folder, so only the combo text is used.
-            If InStr(1, s.Replace("/", "\"), "\", CompareMethod.Text) = 0 Then
+            If InStr(1, Replace(s, "/", "\"), "\", CompareMethod.Text) = 0 Then
                 s = ""
             End If
             Dim ss As String = bildCombo.Text
@@ -1485,7 +1485,7 @@ Module modBilder
                 Spara_Inst("Program", "bakgrund", "branero", "")
             Case "bild"
                 Dim s As String = BildFonster.Text
-                If InStr(1, s.Replace("/", "\"), "\", CompareMethod.Text) = 0 Then
+                If InStr(1, Replace(s, "/", "\"), "\", CompareMethod.Text) = 0 Then
                     s = ""
                 End If
                 Dim ss As String = bildCombo.Text

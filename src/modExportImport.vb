@@ -673,7 +673,7 @@ Partial Module modExportImport
         Dim pos As Integer = 0
 
         Do
-            pos = InStr(1, Fil_UtanSökväg.Replace("/", "\"), "\", CompareMethod.Text)
+            pos = InStr(1, Replace(Fil_UtanSökväg, "/", "\"), "\", CompareMethod.Text)
             If pos > 0 Then
                 Fil_UtanSökväg = Mid(Fil_UtanSökväg, pos + 1)
             End If

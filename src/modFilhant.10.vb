@@ -244,7 +244,7 @@ Partial Module modFilhant
 
         Dim pos As Integer
         Do
-            pos = InStr(1, DBName.Replace("/", "\"), "\", CompareMethod.Text)
+            pos = InStr(1, Replace(DBName, "/", "\"), "\", CompareMethod.Text)
             If pos > 0 Then DBName = Mid(DBName, pos + 1)
         Loop Until pos = 0
 

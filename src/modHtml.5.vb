@@ -120,7 +120,7 @@ Partial Module modHtml
                     Bildfilnamn = inBildFil(i)
                     ' Keeps only the part after the last backslash, so C:\a\b.jpg becomes b.jpg.
                     ' The copy into HtmlArkiv lets the page refer to it by that bare name.
-                    While InStr(1, Bildfilnamn.Replace("/", "\"), "\", CompareMethod.Text) <> 0
+                    While InStr(1, Replace(Bildfilnamn, "/", "\"), "\", CompareMethod.Text) <> 0
                         Bildfilnamn = Mid(Bildfilnamn, 2)
                     End While
                     FileCopy(inBildFil(i), HtmlArkiv & Bildfilnamn)
@@ -143,7 +143,7 @@ Partial Module modHtml
                         MyPic = New Bitmap((inBildFil(i + 1)).Replace("\", "/"))
                         Bild_Bredd = CInt(Text_Bredd / MyPic.Height * MyPic.Width)
                         Bildfilnamn = inBildFil(i + 1)
-                        While InStr(1, Bildfilnamn.Replace("/", "\"), "\", CompareMethod.Text) <> 0
+                        While InStr(1, Replace(Bildfilnamn, "/", "\"), "\", CompareMethod.Text) <> 0
                             Bildfilnamn = Mid(Bildfilnamn, 2)
                         End While
                         FileCopy(inBildFil(i + 1), HtmlArkiv & Bildfilnamn)
@@ -310,7 +310,7 @@ Partial Module modHtml
                         Dim Bild_Bredd As Integer = CInt(Noll / myPic.Height * myPic.Width)
 
                         Dim Bildfilnamn As String = bildnamn
-                        While InStr(1, Bildfilnamn.Replace("/", "\"), "\", CompareMethod.Text) <> 0
+                        While InStr(1, Replace(Bildfilnamn, "/", "\"), "\", CompareMethod.Text) <> 0
                             Bildfilnamn = Mid(Bildfilnamn, 2)
                         End While
 

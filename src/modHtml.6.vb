@@ -326,7 +326,7 @@ Partial Module modHtml
                     imgNamn = sFileNamn
                     ' Removes everything up to the last backslash, so only the file name remains.
                     ' It is used both as the copy target and as the SRC.
-                    While InStr(1, imgNamn.Replace("/", "\"), "\", CompareMethod.Text) <> 0
+                    While InStr(1, Replace(imgNamn, "/", "\"), "\", CompareMethod.Text) <> 0
                         imgNamn = Mid(imgNamn, 2)
                     End While
                     ' HtmlArkiv is joined directly to the name, so it must end with a path

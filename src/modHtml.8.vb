@@ -486,7 +486,7 @@ Partial Module modHtml
                 sColP_file = sColP_path
                 ' Strips everything through the last backslash so only the file name remains, e.g.
                 ' "a\b\c.jpg" becomes "c.jpg".
-                Do Until InStr(1, sColP_file.Replace("/", "\"), "\", CompareMethod.Text) = 0
+                Do Until InStr(1, Replace(sColP_file, "/", "\"), "\", CompareMethod.Text) = 0
                     sColP_file = Mid(sColP_file, 2)
                 Loop
                 ' HtmlArkiv is joined without a separator, so it has to end with one. IMG SRC uses

@@ -64,7 +64,7 @@ Partial Module modHtml
                         bn = bildnamn
                         ' Strips leading characters until no backslash is left, so
                         ' "C:\Bilder\a.jpg" becomes "a.jpg".
-                        While InStr(1, bn.Replace("/", "\"), "\", vbTextCompare) <> 0
+                        While InStr(1, Replace(bn, "/", "\"), "\", vbTextCompare) <> 0
                             bn = Mid(bn, 2)
                         End While
                         ' Under On Error Resume Next, a failed copy is ignored and the IMG tag is

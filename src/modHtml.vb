@@ -141,7 +141,7 @@ Partial Module modHtml
                 ' Drops everything up to the last backslash to get the file name alone, so
                 ' "C:\Bilder\bak.jpg" becomes "bak.jpg". The pages then refer to the copy placed
                 ' in the output folder.
-                Do While InStr(1, test_c.Replace("/", "\"), "\", CompareMethod.Text) <> 0
+                Do While InStr(1, Replace(test_c, "/", "\"), "\", CompareMethod.Text) <> 0
                     test_c = Mid(test_c, 2)
                 Loop
                 FileCopy(test_b, HtmlArkiv & test_c)
@@ -202,7 +202,7 @@ Partial Module modHtml
                 test_b = modAktuellPerson.Hamta_Inst("Print", "bakBild", "Install")
                 If test_b <> "" Then
                     test_c = test_b
-                    Do While InStr(1, test_c.Replace("/", "\"), "\", CompareMethod.Text) <> 0
+                    Do While InStr(1, Replace(test_c, "/", "\"), "\", CompareMethod.Text) <> 0
                         test_c = Mid(test_c, 2)
                     Loop
                     FileCopy(test_b, HtmlArkiv & test_c)

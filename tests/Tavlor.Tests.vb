@@ -55,4 +55,27 @@ Public Class TavlorTests
         Assert.Equal("Med nr", Hamta_Inst(Antavla, "numtyp", "Install"))
         Ppd.Close()
     End Sub
+
+    <Fact>
+    Public Sub TheFarmWindowsFarmChartIsDrawnWithTheFarmItsTextAndItsPersons()
+        Dim fil As String = FamiljeDatabas(1)
+        Kör(fil, "UPDATE Personer SET Adress = 'Norrgården' WHERE Församling = 'Uppsala'")
+        Kör(fil, "INSERT INTO RefGard (Gard, Ort, Text) VALUES ('Norrgården', 'Uppsala', 'Ett kronohemman')")
+        Pro(Sub()
+                Ladda_RefGardLista(tb(17), MouseButtons.Left)
+                Dim lista As ListView = RefGard.Controls.OfType(Of ListView).First()
+                lista.Items(0).Selected = True
+                ListView_DoubleClick(RefGard, lista, MouseButtons.Left)
+                Dim knapp = RefGardInmat.Controls.OfType(Of ToolStrip).First().Items.Cast(Of ToolStripItem).First(Function(k) k.Name.EndsWith("_TavlaGård"))
+                MedSvar(Sub() ToolStripButton_MouseDown(knapp, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)), "OK")
+                Dim mörka As Integer
+                Dim rita As New Threading.Thread(Sub() mörka = Sida()) With {.IsBackground = True}
+                rita.Start()
+                Assert.True(rita.Join(30000), "The farm chart was never drawn")
+                Assert.True(mörka > 100)
+            End Sub)
+        Assert.Contains("Norrgården Uppsala", mm)
+        Assert.Contains("Ett kronohemman", mm)
+        Assert.Contains(mm, Function(r) r IsNot Nothing AndAlso r.StartsWith("3 Erik Berg"))
+    End Sub
 End Class
