@@ -553,7 +553,7 @@ Partial Module ModUtskrift
         Dim rutTypText As String
         rutTypText = Hamta_Inst("Print", "ruttyp", "Install")
         If rutTypText = "" Then
-            rutTypText = RutTyp(0)
+            rutTypText = RutTyp(0, False)
         End If
 
         Dim rutMatt As Integer
@@ -572,10 +572,10 @@ Partial Module ModUtskrift
         rutMatt = 4 * rutMatt
         Dim rMatt As Single = 0
 
-        If rutTypText = RutTyp(0) Then
+        If rutTypText = RutTyp(0, False) Then
             'Ruta "inuti"
             e.Graphics.DrawRectangle(myPen, x, y, RutVidd, RutHojd)
-        ElseIf rutTypText = RutTyp(1) Then
+        ElseIf rutTypText = RutTyp(1, False) Then
             'Rektangulär ruta
             rutTyp2 = 1
             ' Straight edges stop rMatt short of each corner, where a quarter arc in a 2 * rMatt
@@ -602,7 +602,7 @@ Partial Module ModUtskrift
             New Rectangle(x, y + RutHojd - 2 * rMatt, (2 * rMatt), (2 * rMatt)), _
             90, 90)
 
-        ElseIf rutTypText = RutTyp(2) Then
+        ElseIf rutTypText = RutTyp(2, False) Then
             'Normal ruta
 
             rutTyp2 = 2

@@ -2240,8 +2240,8 @@ Err:
                     strr = dr.GetValue(0).ToString
                     ' InStr is case-insensitive here and finds only the first occurrence, so only
                     ' that occurrence is replaced. Example: search "%son", new text "sen", value
-                    ' "Larsson": k is 5, the head is "Lars", the tail is empty because 7 is not
-                    ' greater than 5 + 3, and the result is "Larssen".
+                    ' "Larsson": k is 5, the head is "Lars", the tail is empty because 7 is less
+                    ' than 5 + 3, and the result is "Larssen".
                     k = InStr(1, strr, enastas, CompareMethod.Text)
                     If k > 0 Then
                         originalEnsta = Left(strr, k - 1)

@@ -315,7 +315,7 @@ Namespace Global.System.Data.OleDb
 
         Friend Sub Register()
             If registrerad Then Return
-            For Each t As Type In {GetType(SvenskNoCase), GetType(JetLike), GetType(JetLike3), GetType(JetLeft), GetType(JetRight), GetType(JetIsNull), GetType(JetVal), GetType(JetInStr)}
+            For Each t As Type In {GetType(SvenskNoCase), GetType(JetLike), GetType(JetLeft), GetType(JetRight), GetType(JetIsNull), GetType(JetVal), GetType(JetInStr)}
                 SqliteFunction.RegisterFunction(t)
             Next
             registrerad = True
@@ -445,11 +445,6 @@ Namespace Global.System.Data.OleDb
             If TypeOf args(0) Is DBNull OrElse TypeOf args(1) Is DBNull Then Return DBNull.Value
             Return If(Pattern(Text(args(0))).IsMatch(Text(args(1))), 1, 0)
         End Function
-    End Class
-
-    <SqliteFunction(Name:="like", Arguments:=3, FuncType:=FunctionType.Scalar)>
-    Friend Class JetLike3
-        Inherits JetLike
     End Class
 
     <SqliteFunction(Name:="jetleft", Arguments:=2, FuncType:=FunctionType.Scalar)>

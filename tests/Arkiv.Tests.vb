@@ -24,28 +24,25 @@ Public Class ArkivTests
     <Fact>
     Public Sub ExportWritesTheFamilyAndImportReadsItBack()
         Dim fil As String = FamiljeDatabas()
-        skarp = True
-        Try
-            Ladda_Export(MouseButtons.Left)
-            Assert.Equal(FilKatalog(fil) & "ged1.ged", Export.txtFilnamn.Text)
-            Dim ged As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".ged")
-            Export.txtFilnamn.Text = ged
-            Export.txtPersonnr.Text = "*"
-            Export_OK()
-            Dim text As String = File.ReadAllText(ged)
-            Assert.Contains("1 FILE " & Path.GetFileName(fil), text)
-            Assert.Contains("Karl", text)
-            Assert.Contains("2 DATE 12 JUN 1874", text)
+        Pro(Sub()
+                Ladda_Export(MouseButtons.Left)
+                Assert.Equal(FilKatalog(fil) & "ged1.ged", Export.txtFilnamn.Text)
+                Dim ged As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".ged")
+                Export.txtFilnamn.Text = ged
+                Export.txtPersonnr.Text = "*"
+                Export_OK()
+                Dim text As String = File.ReadAllText(ged)
+                Assert.Contains("1 FILE " & Path.GetFileName(fil), text)
+                Assert.Contains("Karl", text)
+                Assert.Contains("2 DATE 12 JUN 1874", text)
 
-            Dim ny As String = NyDatabas()
-            Ladda_Import(MouseButtons.Left)
-            Import.txtFilnamn.Text = ged
-            Import_OK()
-            Assert.Equal(3L, CLng(Värde(ny, "SELECT COUNT(*) FROM Personer")))
-            Assert.Equal("Erik", Värde(ny, "SELECT p.Förnamn FROM Barn b JOIN Personer p ON p.Personnr = b.Personnr"))
-        Finally
-            skarp = False
-        End Try
+                Dim ny As String = NyDatabas()
+                Ladda_Import(MouseButtons.Left)
+                Import.txtFilnamn.Text = ged
+                Import_OK()
+                Assert.Equal(3L, CLng(Värde(ny, "SELECT COUNT(*) FROM Personer")))
+                Assert.Equal("Erik", Värde(ny, "SELECT p.Förnamn FROM Barn b JOIN Personer p ON p.Personnr = b.Personnr"))
+            End Sub)
     End Sub
 End Class
 
@@ -71,14 +68,11 @@ Public Class ArkivFilTests
         File.WriteAllLines(txt, {"Person- och lokalhistoriskt forskarcentrum", "döda, i Uppsala", "post: 1",
                                  "Lind, Ivar", "född 1820", "död 12/3 1890 i Tierp", "källa: Tierp F:1"},
                            Text.Encoding.GetEncoding(28591))
-        skarp = True
-        Try
-            Ladda_ImportText(MouseButtons.Left)
-            ImportText.txtFilnamn.Text = txt
-            ImportText_OK()
-        Finally
-            skarp = False
-        End Try
+        Pro(Sub()
+                Ladda_ImportText(MouseButtons.Left)
+                ImportText.txtFilnamn.Text = txt
+                ImportText_OK()
+            End Sub)
         Dim rad As Object() = Rader(fil, "SELECT Förnamn, Efternamn, Kön, DödFörsamling FROM Personer").Single()
         Assert.Equal({"Ivar", "Lind", "M", "Tierp"}, rad.Select(Function(v) CStr(v)).ToArray())
     End Sub
@@ -87,16 +81,13 @@ Public Class ArkivFilTests
     Public Sub PersonsFromAnotherDatabaseAreAddedRenumberedAndTempGedIsGone()
         Dim annan As String = FamiljeDatabas()
         Dim fil As String = FamiljeDatabas()
-        skarp = True
-        Try
-            Ladda_FrAnnan(MouseButtons.Left)
-            FrAnnan.txtFilnamn.Text = annan
-            FrAnnan.txtPersonnr.Text = "*"
-            FrAnnan.chkOmnumrering.Checked = False
-            FranAnnanBas_OK()
-        Finally
-            skarp = False
-        End Try
+        Pro(Sub()
+                Ladda_FrAnnan(MouseButtons.Left)
+                FrAnnan.txtFilnamn.Text = annan
+                FrAnnan.txtPersonnr.Text = "*"
+                FrAnnan.chkOmnumrering.Checked = False
+                FranAnnanBas_OK()
+            End Sub)
         Assert.Equal(fil, DBName)
         Assert.Equal(6L, CLng(Värde(fil, "SELECT COUNT(*) FROM Personer")))
         Assert.Equal("Erik", Värde(fil, "SELECT p.Förnamn FROM Barn b JOIN Personer p ON p.Personnr = b.Personnr WHERE b.Personnr > 3"))

@@ -95,12 +95,9 @@ Public Class DatahanteringMerTests
     Public Sub AFosterChildIsMarkedInTheFamily()
         Dim fil As String = FamiljeDatabas(1)
         Kör(fil, "INSERT INTO Personer (Personnr, Kön, Förnamn, Efternamn) VALUES (4, 'Q', 'Brita', 'Lind')")
-        skarp = True
-        Try
-            Fosterbarn_OK(1, 4)
-        Finally
-            skarp = False
-        End Try
+        Pro(Sub()
+                Fosterbarn_OK(1, 4)
+            End Sub)
         Assert.Equal(1L, CLng(Värde(fil, "SELECT COUNT(*) FROM Barn WHERE Familjenr = 1 AND Personnr = -4")))
     End Sub
 End Class
@@ -113,39 +110,33 @@ Public Class KlicknDropTests
         Dim fil As String = NyDatabas()
         Kör(fil, "INSERT INTO Personer (Personnr, Kön, Förnamn, Efternamn) VALUES (1, 'M', 'Nils', 'Holm'), (2, 'Q', 'Karin', 'Holm')")
         VisaNyPerson(AktuellPerson, 1)
-        skarp = True
-        Try
-            AktuellPersonK_Ladda(MouseButtons.Left)
-            VisaNyPerson(AktuellPersonK, 2)
-            Assert.Equal(2L, CLng(pRutaK(0).Tag))
-            Assert.Equal(1L, CLng(pRuta(0).Tag))
-            AktuellPersonK.Close()
-            Ladda_KlicknDrop(MouseButtons.Left)
-            Dim son As Label = KlicknDrop.Controls.OfType(Of Label).First(Function(l) l.Name = "kPerson4")
-            MedSvar(Sub() KlicknDropMouseDown(son, MouseButtons.Left), "Yes", "OK")
-        Finally
-            skarp = False
-        End Try
+        Pro(Sub()
+                AktuellPersonK_Ladda(MouseButtons.Left)
+                VisaNyPerson(AktuellPersonK, 2)
+                Assert.Equal(2L, CLng(pRutaK(0).Tag))
+                Assert.Equal(1L, CLng(pRuta(0).Tag))
+                AktuellPersonK.Close()
+                Ladda_KlicknDrop(MouseButtons.Left)
+                Dim son As Label = KlicknDrop.Controls.OfType(Of Label).First(Function(l) l.Name = "kPerson4")
+                MedSvar(Sub() KlicknDropMouseDown(son, MouseButtons.Left), "Yes", "OK")
+            End Sub)
         Dim erik As Long = CLng(Värde(fil, "SELECT Personnr FROM Personer WHERE Förnamn = 'Erik'"))
         Assert.True(erik > 2)
-        Dim familj As Object = Värde(fil, "SELECT Familjenr FROM Barn WHERE Personnr = " & erik)
-        Assert.Equal(1L, CLng(Värde(fil, "SELECT Personnr FROM Familjer WHERE Familjenr = " & CLng(familj))))
+        Dim familj As Object = Värde(fil, "SELECT Familjenr FROM Barn WHERE Personnr = ?", erik)
+        Assert.Equal(1L, CLng(Värde(fil, "SELECT Personnr FROM Familjer WHERE Familjenr = ?", familj)))
     End Sub
 
     <Fact>
     Public Sub AFarmIsStoredWithItsTextAndListed()
         Dim fil As String = FamiljeDatabas(1)
-        skarp = True
-        Try
-            Ladda_RefGardLista(tb(17), MouseButtons.Left)
-            Ladda_RefGardText("", "", MouseButtons.Left)
-            Text_Refgard(0).Text = "Norrgården"
-            Text_Refgard(1).Text = "Marma"
-            Text_Refgard(2).Text = "Kronohemman, 1/4 mantal"
-            OKForm(RefGardInmat, MouseButtons.Left)
-        Finally
-            skarp = False
-        End Try
+        Pro(Sub()
+                Ladda_RefGardLista(tb(17), MouseButtons.Left)
+                Ladda_RefGardText("", "", MouseButtons.Left)
+                Text_Refgard(0).Text = "Norrgården"
+                Text_Refgard(1).Text = "Marma"
+                Text_Refgard(2).Text = "Kronohemman, 1/4 mantal"
+                OKForm(RefGardInmat, MouseButtons.Left)
+            End Sub)
         Assert.Equal("Kronohemman, 1/4 mantal", Värde(fil, "SELECT Text FROM RefGard WHERE Gard = 'Norrgården' AND Ort = 'Marma'"))
     End Sub
 End Class

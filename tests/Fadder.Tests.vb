@@ -3,16 +3,13 @@ Public Class FadderXtabellTests
     <Fact>
     Public Sub GodparentsEnteredWithOkAreRowsOfFaddrarAndShowAgain()
         Dim fil As String = FamiljeDatabas(3)
-        skarp = True
-        Try
-            Fadder_Open(AktuellPerson, MouseButtons.Left)
-            Assert.True(IsFormOpen(Fadder))
-            Text_FadNr(0).Text = "2"
-            Text_FadText(1).Text = "Gustav Lind, bonde i Tierp"
-            OKFadder(Fadder)
-        Finally
-            skarp = False
-        End Try
+        Pro(Sub()
+                Fadder_Open(AktuellPerson, MouseButtons.Left)
+                Assert.True(IsFormOpen(Fadder))
+                Text_FadNr(0).Text = "2"
+                Text_FadText(1).Text = "Gustav Lind, bonde i Tierp"
+                OKFadder(Fadder)
+            End Sub)
         Assert.Equal(2L, CLng(Värde(fil, "SELECT Fadder FROM Faddrar WHERE Personnr = 3 AND Ordning = 1")))
         Assert.Equal("Gustav Lind, bonde i Tierp", Värde(fil, "SELECT TextFält FROM Faddrar WHERE Personnr = 3 AND Ordning = 2"))
         Assert.True(IsFormOpen(Fadder))
@@ -26,23 +23,20 @@ Public Class FadderXtabellTests
     Public Sub XTableSearchFindsTheMatchingRowsAndGoesToThePerson()
         Dim fil As String = FamiljeDatabas(3)
         Underhall(False)
-        skarp = True
-        Try
-            MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:soldat")
-            Underhall(True)
-            Kör(fil, "INSERT INTO [1:Soldat] (Personnr, Ordning, Regemente, Rote) VALUES (1, 1, 'Upplands regemente', 'Berg'), (3, 1, 'Upplands regemente', 'Lind')")
-            VisaNyPerson(AktuellPerson, 3)
-            Ladda_SokXtabell(1, SokXtab1, MouseButtons.Left, "")
-            Assert.True(IsFormOpen(SokXtab1))
-            Assert.Equal("Rote", Lab_SokX1(7 + 6).Text)
-            Text_SokX1(7).Text = "berg"
-            OKSokXTab(SokXtab1)
-            Assert.Equal(1, SokXtab1LViewResultat.Items.Count)
-            SokXtab1LViewResultat.Items(0).Selected = True
-            ListView_DoubleClick(SokXtab1, SokXtab1LViewResultat, MouseButtons.Left)
-        Finally
-            skarp = False
-        End Try
+        Pro(Sub()
+                MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:soldat")
+                Underhall(True)
+                Kör(fil, "INSERT INTO [1:Soldat] (Personnr, Ordning, Regemente, Rote) VALUES (1, 1, 'Upplands regemente', 'Berg'), (3, 1, 'Upplands regemente', 'Lind')")
+                VisaNyPerson(AktuellPerson, 3)
+                Ladda_SokXtabell(1, SokXtab1, MouseButtons.Left, "")
+                Assert.True(IsFormOpen(SokXtab1))
+                Assert.Equal("Rote", Lab_SokX1(7 + 6).Text)
+                Text_SokX1(7).Text = "berg"
+                OKSokXTab(SokXtab1)
+                Assert.Equal(1, SokXtab1LViewResultat.Items.Count)
+                SokXtab1LViewResultat.Items(0).Selected = True
+                ListView_DoubleClick(SokXtab1, SokXtab1LViewResultat, MouseButtons.Left)
+            End Sub)
         Assert.Equal(1L, CLng(pRuta(0).Tag))
     End Sub
 End Class

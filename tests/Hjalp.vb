@@ -85,23 +85,29 @@ Public Module Hjalp
         Return Rader(fil, "SELECT name FROM sqlite_master WHERE type='table'").Select(Function(r) CStr(r(0))).ToList()
     End Function
 
-    Public Function Rader(fil As String, sql As String) As List(Of Object())
+    ''' <summary>The rows of sql, its ? marks taken from värden in order.</summary>
+    Public Function Rader(fil As String, sql As String, ParamArray värden() As Object) As List(Of Object())
         Dim lista As New List(Of Object())
         Using cn As New SqliteConnection("Data Source=" & fil.Replace("\", "/") & ";Version=3;Journal Mode=WAL")
             cn.Open()
-            Using cmd As New SqliteCommand(sql, cn), r As SqliteDataReader = cmd.ExecuteReader()
-                While r.Read()
-                    Dim v(r.FieldCount - 1) As Object
-                    r.GetValues(v)
-                    lista.Add(v)
-                End While
+            Using cmd As New SqliteCommand(sql, cn)
+                For Each värde As Object In värden
+                    cmd.Parameters.Add(New SqliteParameter With {.Value = värde})
+                Next
+                Using r As SqliteDataReader = cmd.ExecuteReader()
+                    While r.Read()
+                        Dim v(r.FieldCount - 1) As Object
+                        r.GetValues(v)
+                        lista.Add(v)
+                    End While
+                End Using
             End Using
         End Using
         Return lista
     End Function
 
-    Public Function Värde(fil As String, sql As String) As Object
-        Return Rader(fil, sql).Select(Function(r) r(0)).FirstOrDefault()
+    Public Function Värde(fil As String, sql As String, ParamArray värden() As Object) As Object
+        Return Rader(fil, sql, värden).Select(Function(r) r(0)).FirstOrDefault()
     End Function
 End Module
 
@@ -178,10 +184,5 @@ Public Module Anslutningar
         Dim cn As Object = Activator.CreateInstance(typ, ConnString(""))
         cn.Open()
         Return cn
-    End Function
-
-    Public Function Läsare(cn As Object, sql As String) As Object
-        Dim typ As Type = GetType(MDIBranero).Assembly.GetType("System.Data.OleDb.OleDbCommand")
-        Return Activator.CreateInstance(typ, sql, cn).ExecuteReader()
     End Function
 End Module

@@ -8,7 +8,7 @@ Public Class InmatningTests
         Text_Inmat(3).Text = "Åsa"
         Text_Inmat(4).Text = "Berg"
         OKForm(Inmatning, MouseButtons.Left)
-        Assert.Equal("Åsa", Värde(fil, "SELECT Förnamn FROM Personer WHERE Personnr=" & nr))
+        Assert.Equal("Åsa", Värde(fil, "SELECT Förnamn FROM Personer WHERE Personnr = ?", nr))
         Assert.Equal(CLng(nr), CLng(pRuta(0).Tag))
     End Sub
 
@@ -19,8 +19,8 @@ Public Class InmatningTests
         Dim far As Long = CLng(Text_Inmat(0).Text)
         Text_Inmat(3).Text = "Per"
         OKForm(Inmatning, MouseButtons.Left)
-        Dim farsFamilj As Object = Värde(fil, "SELECT Familjenr FROM Familjer WHERE Personnr = " & far)
-        Assert.Equal(1L, CLng(Värde(fil, "SELECT Personnr FROM Barn WHERE Familjenr = " & CLng(farsFamilj))))
+        Dim farsFamilj As Object = Värde(fil, "SELECT Familjenr FROM Familjer WHERE Personnr = ?", far)
+        Assert.Equal(1L, CLng(Värde(fil, "SELECT Personnr FROM Barn WHERE Familjenr = ?", farsFamilj)))
 
         VisaNyPerson(AktuellPerson, 3)
         Inmatning_Visa_Ny(13, MouseButtons.Left)
@@ -28,14 +28,14 @@ Public Class InmatningTests
         Text_Inmat(3).Text = "Maria"
         OKForm(Inmatning, MouseButtons.Left)
         Dim familj As Long = CLng(Värde(fil, "SELECT Familjenr FROM Familjer WHERE Personnr = 3"))
-        Assert.Equal(familj, CLng(Värde(fil, "SELECT Familjenr FROM Familjer WHERE Personnr = " & maka)))
+        Assert.Equal(familj, CLng(Värde(fil, "SELECT Familjenr FROM Familjer WHERE Personnr = ?", maka)))
 
         VisaNyPerson(AktuellPerson, 3)
         Inmatning_Visa_Ny(14, MouseButtons.Left)
         Dim son As Long = CLng(Text_Inmat(0).Text)
         Text_Inmat(3).Text = "Olof"
         OKForm(Inmatning, MouseButtons.Left)
-        Assert.Equal(familj, CLng(Värde(fil, "SELECT Familjenr FROM Barn WHERE Personnr = " & son)))
+        Assert.Equal(familj, CLng(Värde(fil, "SELECT Familjenr FROM Barn WHERE Personnr = ?", son)))
         VisaNyPerson(AktuellPerson, son)
         Assert.Equal(3L, CLng(pRuta(1).Tag))
         Assert.Equal(maka, CLng(pRuta(2).Tag))
@@ -178,9 +178,9 @@ Public Class InmatningMerTests
         Dim nr As Long = CLng(Text_Inmat(0).Text)
         Text_Inmat(3).Text = "Tillfällig"
         OKForm(Inmatning, MouseButtons.Left)
-        Assert.Equal(1L, CLng(Värde(fil, "SELECT COUNT(*) FROM Personer WHERE Personnr = " & nr)))
+        Assert.Equal(1L, CLng(Värde(fil, "SELECT COUNT(*) FROM Personer WHERE Personnr = ?", nr)))
         MedSvar(Sub() Ångra(), "Yes")
-        Assert.Equal(0L, CLng(Värde(fil, "SELECT COUNT(*) FROM Personer WHERE Personnr = " & nr)))
+        Assert.Equal(0L, CLng(Värde(fil, "SELECT COUNT(*) FROM Personer WHERE Personnr = ?", nr)))
     End Sub
 
     <Fact>

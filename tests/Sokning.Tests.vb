@@ -122,16 +122,13 @@ Public Class SorteringRelationTests
     <Fact>
     Public Sub SortedListOpensThePreviewWithTheChosenPersons()
         FamiljeDatabas(1)
-        skarp = True
-        Try
-            MedSvar(Sub()
-                        Ladda_Sortering(MouseButtons.Left)
-                        Text_SSok(4).Text = "berg"
-                        Sortering_Starta()
-                    End Sub, "OK")
-        Finally
-            skarp = False
-        End Try
+        Pro(Sub()
+                MedSvar(Sub()
+                            Ladda_Sortering(MouseButtons.Left)
+                            Text_SSok(4).Text = "berg"
+                            Sortering_Starta()
+                        End Sub, "OK")
+            End Sub)
         Assert.True(IsFormOpen(Ppd))
         Dim rader = ModUtskrift.m.Where(Function(r) r IsNot Nothing).ToList()
         Assert.Contains(rader, Function(r) r.Contains("Karl"))
@@ -143,14 +140,11 @@ Public Class SorteringRelationTests
         Dim fil As String = FamiljeDatabas(3)
         Kör(fil, "INSERT INTO Personer (Personnr, Kön, Förnamn, Efternamn) VALUES (4, 'Q', 'Brita', 'Berg')")
         Kör(fil, "INSERT INTO Barn (Familjenr, Ordning, Personnr) VALUES (1, 2, 4)")
-        skarp = True
-        Try
-            Ladda_Relation(10, "Sök relation", MouseButtons.Left)
-            Relation.txtPerson2.Text = "4"
-            MedSvar(Sub() Relation_OK(Relation, MouseButtons.Left), "OK")
-        Finally
-            skarp = False
-        End Try
+        Pro(Sub()
+                Ladda_Relation(10, "Sök relation", MouseButtons.Left)
+                Relation.txtPerson2.Text = "4"
+                MedSvar(Sub() Relation_OK(Relation, MouseButtons.Left), "OK")
+            End Sub)
         Assert.True(IsFormOpen(Ppd))
         Assert.Contains("Karl Berg", Ppd.Text)
     End Sub

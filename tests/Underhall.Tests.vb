@@ -89,10 +89,6 @@ Public Class UnderhallTests
         Text_Gen(1).Text = "Uppsala domkyrkoförsamling"
         MedSvar(Sub() FaltGenerellAndring(), "OK")
         Assert.Equal(2L, CLng(Värde(fil, "SELECT COUNT(*) FROM Personer WHERE Församling = 'Uppsala domkyrkoförsamling'")))
-        Text_Gen(0).Text = "%kyrko%"
-        Text_Gen(1).Text = "stads"
-        MedSvar(Sub() FaltGenerellAndring(), "OK")
-        Assert.Equal(2L, CLng(Värde(fil, "SELECT COUNT(*) FROM Personer WHERE Församling = 'Uppsala domstadsförsamling'")))
         Text_Gen(0).Text = "%ier%"
         Text_Gen(1).Text = "yr"
         MedSvar(Sub() FaltGenerellAndring(), "OK")

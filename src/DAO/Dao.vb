@@ -138,7 +138,7 @@ Namespace Global.DAO
         ' The CompactDatabase method of dao.DBEngine Interface
         ' </summary>
         <DispId(1610809354)>
-        Sub CompactDatabase(<[In]> <MarshalAs(UnmanagedType.BStr)> ByVal SrcName As String, <[In]> <MarshalAs(UnmanagedType.BStr)> ByVal DstName As String, <[In]> <MarshalAs(UnmanagedType.Struct)> Optional ByVal DstLocale As Object = Nothing, <[In]> <MarshalAs(UnmanagedType.Struct)> Optional ByVal Options As Object = Nothing, <[In]> <MarshalAs(UnmanagedType.Struct)> Optional ByVal SrcLocale As Object = Nothing)
+        Sub CompactDatabase(<[In]> <MarshalAs(UnmanagedType.BStr)> ByVal SrcName As String, <[In]> <MarshalAs(UnmanagedType.BStr)> ByVal DstName As String, <[In]> <[Optional]> <MarshalAs(UnmanagedType.Struct)> ByVal DstLocale As Object, <[In]> <[Optional]> <MarshalAs(UnmanagedType.Struct)> ByVal Options As Object, <[In]> <[Optional]> <MarshalAs(UnmanagedType.Struct)> ByVal SrcLocale As Object)
 
         ' <summary>
         ' The CreateDatabase method of dao.DBEngine Interface
