@@ -839,9 +839,9 @@ Err:
         Dim tabell As String = Mid(AnaGrid.Text, 9)
         AnaGrid.Validate()
         ' Every finished cell edit is written to the database at once.
-        AnaDbGrid.CurrentRow.DataBoundItem.EndEdit()
+        AnaDbGrid.Rows(e.RowIndex).DataBoundItem.EndEdit()
         myDA.Update(myDataSet.Tables(tabell))
-        myDataSet.AcceptChanges()
+        AnaDbGrid.Rows(e.RowIndex).DataBoundItem.Row.AcceptChanges()
     End Sub
 
     Public Sub Resize_AnaGrid()

@@ -267,6 +267,8 @@ Namespace Global.System.Data.OleDb
                     Dim c As New OleDbCommand("", cn)
                     Select Case rad.RowState
                         Case DataRowState.Added
+                            ' Jet refuses a row whose key is Null, where SQLite would store it.
+                            If nycklar.Any(Function(k) IsDBNull(rad(k))) Then Throw New InvalidOperationException("Index or primary key cannot contain a Null value.")
                             c.CommandText = "INSERT INTO [" & tabell & "] ([" & String.Join("],[", kolumner) & "]) VALUES (" & String.Join(",", kolumner.Select(Function(k) "?")) & ")"
                             For Each k As String In kolumner
                                 c.Parameters.AddWithValue(k, rad(k))
