@@ -132,9 +132,9 @@ Public Class BildfonsterTests
         Assert.Equal(40, bild.Image.Width)
         MedSvar(AddressOf BildFonster_VisaBild, "fil:" & jpg)
         Dim knapp As ToolStripItem = BildFonster.Controls.OfType(Of ToolStrip).First().Items("Bildfönster_Bakgrund")
-        ToolStripButton_MouseDown(knapp, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Tryck(knapp)
         Assert.Equal(jpg, Hamta_Inst("Program", "bakgrund", ""))
-        ToolStripButton_MouseDown(knapp, New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
+        Tryck(knapp, MouseButtons.Right)
         Assert.Null(Huvud.BackgroundImage)
 
         Dim släpp = GetType(Form).GetMethod("OnDragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)

@@ -106,7 +106,7 @@ Public Class SokningMerTests
                 Ladda_Sokning(MouseButtons.Left)
                 Text_Sok(3).Text = "Karl"
                 Menyer_Sokval(Sokning, True)
-                MedSvar(Sub() ToolStripButton_MouseDown(tBtn_Sokning(2), New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)), "text:Karlar")
+                MedSvar(Sub() Tryck(tBtn_Sokning(2)), "text:Karlar")
                 Assert.Equal("Karlar", Huvud.Sokinst1.Text)
                 Sokning.Close()
                 Sokval_Oppna(1, MouseButtons.Left)

@@ -67,7 +67,7 @@ Public Class TavlorTests
                 lista.Items(0).Selected = True
                 ListView_DoubleClick(RefGard, lista, MouseButtons.Left)
                 Dim knapp = RefGardInmat.Controls.OfType(Of ToolStrip).First().Items.Cast(Of ToolStripItem).First(Function(k) k.Name.EndsWith("_TavlaGård"))
-                MedSvar(Sub() ToolStripButton_MouseDown(knapp, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)), "OK")
+                MedSvar(Sub() Tryck(knapp), "OK")
                 Dim mörka As Integer
                 Dim rita As New Threading.Thread(Sub() mörka = Sida()) With {.IsBackground = True}
                 rita.Start()
