@@ -1563,8 +1563,8 @@ Err:
                 End If
 
 
-                If UBound(Text_skapaX) < i Then
-                    ReDim Preserve Text_skapaX(i)
+                If i = 0 Then
+                    ReDim Text_skapaX(allafalt - 1)
                 End If
                 Text_skapaX(i) = txtInmatning(i)
             Next i

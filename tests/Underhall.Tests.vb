@@ -149,6 +149,25 @@ Public Class TabellTests
     End Sub
 
     <Fact>
+    Public Sub ASecondXTableWithFewerFieldsGetsOnlyItsOwnFields()
+        Dim fil As String = FamiljeDatabas()
+        Underhall(False)
+        Pro(Sub()
+                For Each fält As String() In {New String() {"Bouppteckning", "Datum", "Tillgångar", "Skulder", "Behållning", "Förrättare", "Källa"}, New String() {"Gård", "Gårdsnamn", "Socken", "Mantal"}}
+                    MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:" & (fält.Length - 1) & ",1", "OK")
+                    Dim rutor = SkapaXTabell.Controls.OfType(Of TextBox).OrderBy(Function(t) t.Top).ToList()
+                    rutor(0).Text = fält(0)
+                    For i As Integer = 1 To fält.Length - 1
+                        rutor(i + 1).Text = fält(i)
+                    Next
+                    Tryck(SkapaXTabell.Controls.OfType(Of ToolStrip).First().Items(0))
+                Next
+                Dim gård As String = Tabeller(fil).First(Function(t) t.EndsWith(":Gård"))
+                Assert.Equal({"Personnr", "Gårdsnamn", "Socken", "Mantal"}, Rader(fil, "PRAGMA table_info([" & gård & "])").Select(Function(r) CStr(r(1))))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub InLightAddTableOnlyShowsTheKeyPrompt()
         Dim fil As String = FamiljeDatabas()
         Kör(fil, "DROP TABLE Antavla")
