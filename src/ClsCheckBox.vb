@@ -52,8 +52,11 @@ Public Class ClsCheckBox
 
     Public Sub Remove()
         If Count > 0 Then
-            HostForm.Controls.Remove(Item(Count - 1))
+            Dim afanktBox As CheckBox = Item(Count - 1)
+            HostForm.Controls.Remove(afanktBox)
+            RemoveHandler afanktBox.CheckedChanged, AddressOf CheckedChangedHandler
             List.RemoveAt(Count - 1)
+            afanktBox.Dispose()
         End If
     End Sub
 
