@@ -62,7 +62,7 @@ Public Class ClsTextboxInmatning
         tBox = CType(sender, TextBox)
         modAktuellPerson.Menyer_Redigera(tBox, False)
 
-        tBoxForm = sender.parent
+        tBoxForm = TryCast(sender.parent, Form)
 
         ' On the five entry forms, focus is handed to the form itself only while that form's
         ' unsaved-change flag is set.
@@ -290,12 +290,14 @@ Public Class ClsTextboxInmatning
             If My.Computer.Keyboard.AltKeyDown Then
 
                 FileOpen(1, FileN, OpenMode.Input)
-
-                While Not EOF(1)
-                    FileText = LineInput(1)
-                    tBox.Text &= FileText & Chr(13) & Chr(10)
-                End While
-                FileClose(1)
+                Try
+                    While Not EOF(1)
+                        FileText = LineInput(1)
+                        tBox.Text &= FileText & Chr(13) & Chr(10)
+                    End While
+                Finally
+                    FileClose(1)
+                End Try
             Else
                 tBox.Text &= FileN
 
@@ -308,7 +310,7 @@ Public Class ClsTextboxInmatning
         Dim tmpForm As Form
 
         tBox = CType(sender, TextBox)
-        tmpForm = sender.parent
+        tmpForm = tBox.FindForm()
         ' Reset on every press so a move flag left from an earlier drag cannot empty a box later.
         DragMove = False
 
