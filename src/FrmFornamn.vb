@@ -33,6 +33,7 @@ Friend Class FrmFornamn
 	
 	
 	Private Sub FrmFornamn_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
+		If Me.WindowState <> System.Windows.Forms.FormWindowState.Minimized Then FrmFornamn_ResizeEnd(eventSender, eventArgs)
 	
 	End Sub
 	
