@@ -83,20 +83,20 @@ Partial Public Class FrmInstallning
     End Sub
 
     Private Sub Btnfarg1_Click(sender As Object, e As EventArgs) Handles btnfarg1.Click
-        ColorDialog_Visa(1, btnfarg0.BackColor)
+        ColorDialog_Visa(1, btnfarg1.BackColor)
 
     End Sub
 
     Private Sub Btnfarg2_Click(sender As Object, e As EventArgs) Handles btnfarg2.Click
-        ColorDialog_Visa(2, btnfarg1.BackColor)
+        ColorDialog_Visa(2, btnfarg2.BackColor)
     End Sub
 
     Private Sub Btnfarg3_Click(sender As Object, e As EventArgs) Handles btnfarg3.Click
-        ColorDialog_Visa(3, btnfarg2.BackColor)
+        ColorDialog_Visa(3, btnfarg3.BackColor)
     End Sub
 
     Private Sub Btnfarg4_Click(sender As Object, e As EventArgs) Handles btnfarg4.Click
-        ColorDialog_Visa(4, btnfarg3.BackColor)
+        ColorDialog_Visa(4, btnfarg4.BackColor)
 
     End Sub
 
@@ -197,7 +197,7 @@ Partial Public Class FrmInstallning
                 ' Program/Farg20. For example, A=255, R=18, G=52, B=86 gives "FF123456". The reset
                 ' handler writes the same key in the same format, so whatever reads it sees one
                 ' format.
-                Call Spara_Inst("Program", "Farg20", (Hex(i_farg.A) + Hex(i_farg.R) + Hex(i_farg.G) + Hex(i_farg.B)), "")
+                Call Spara_Inst("Program", "Farg20", (Hex(i_farg.A).PadLeft(2, "0"c) + Hex(i_farg.R).PadLeft(2, "0"c) + Hex(i_farg.G).PadLeft(2, "0"c) + Hex(i_farg.B).PadLeft(2, "0"c)), "")
 
             End If
         End With
@@ -211,7 +211,7 @@ Partial Public Class FrmInstallning
         With MDIBranero
             ' The background is applied before it is saved, as in BtnBakgrund_Click.
             .MDIBranero_BackColor(bakgr_farg)
-            Call Spara_Inst("Program", "Farg20", (Hex(bakgr_farg.A) + Hex(bakgr_farg.R) + Hex(bakgr_farg.G) + Hex(bakgr_farg.B)), "")
+            Call Spara_Inst("Program", "Farg20", (Hex(bakgr_farg.A).PadLeft(2, "0"c) + Hex(bakgr_farg.R).PadLeft(2, "0"c) + Hex(bakgr_farg.G).PadLeft(2, "0"c) + Hex(bakgr_farg.B).PadLeft(2, "0"c)), "")
 
         End With
     End Sub
