@@ -18,8 +18,8 @@ Public NotInheritable Class FrmStartbild
         ' 534, window 550 gives 616.
         Width = x - Me.ClientSize.Width + Width
         Height = y - Me.ClientSize.Height + Height
-        Left = (Screens(1).WorkingArea.Width - Width) / 2
-        Top = (Screens(1).WorkingArea.Height - Height) / 2
+        Left = (Screens(0).WorkingArea.Width - Width) / 2
+        Top = (Screens(0).WorkingArea.Height - Height) / 2
 
         aPicBox.Image = My.Resources.ResourceAna.Branero_X
 
