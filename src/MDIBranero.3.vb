@@ -90,6 +90,7 @@ Partial Public Class MDIBranero
             Dim InputFile As String = OpenFileDialog.FileName
             OppnaDatabas(InputFile)
         End If
+        OpenFileDialog.Dispose()
     End Sub
     ''' <summary>
     ''' Acts as a toggle: with no database open it reopens the file named in Senast1Menu, otherwise
