@@ -93,6 +93,7 @@ Partial Public Class MDIBranero
                 ' every other form gets it in tumme(0), with no resizing.
                 If Me.ActiveControl.Text = "Bildfönster" Then
                     ximage = My.Computer.Clipboard.GetImage()
+                    If ximage Is Nothing Then Exit Sub
                     bild.Image = ximage
                     Dim xwidth As Integer = bild.Width
                     ' The height is scaled to keep the clipboard image's aspect ratio at the
