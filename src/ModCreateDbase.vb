@@ -100,6 +100,9 @@ Module ModCreateDbase
                     If f3 > 0 Then
                         Mall(antFält) = Left(s2, f3 - 1)
                         s2 = Mid(s2, f3 + 1)
+                    Else
+                        Mall(antFält) = s2
+                        s2 = ""
                     End If
                 Loop
                 If MallNamn <> "" Then
