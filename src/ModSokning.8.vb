@@ -112,6 +112,8 @@ Partial Module modSokning
 				
 				RecAntal = CLng(myReader1.GetValue(0).ToString())
 				strFamiljVärde(0) = CStr(RecAntal)
+				strFamiljVärde(1) = ""
+				strFamiljVärde(2) = ""
 				' Föräldrar fills FNrSvar with the two parents' person numbers; 0 means no parent,
 				' and that column is not looked up.
 				Föräldrar(RecAntal, FNrSvar(0), FNrSvar(1), Con)
@@ -280,16 +282,19 @@ Partial Module modSokning
 								Exit Do
 							End If
 						Loop 
+						myReader2.Close()
 						My.Application.DoEvents()
 						If AvBrytSokning Then
 							Exit Do
 						End If
 					Loop 
+					myReader1.Close()
 					My.Application.DoEvents()
 					If AvBrytSokning Then
 						Exit Do
 					End If
 				Loop 
+				myReaderP2.Close()
 				My.Application.DoEvents()
 				If AvBrytSokning Then
 					Exit Do
