@@ -365,7 +365,7 @@ Partial Module ModUtskrift
                         m1Font(dInt2) = 0
                     Next
 
-                    For u = i To antal2fam
+                    For u = i To antal1fam
                         mm1fam(u) = mm1fam(u) + diff
                     Next u
 
@@ -573,6 +573,8 @@ Hopp:
                 e.Graphics.DrawLine(myPen, x1 + vidd, minY, x1 + vidd, y2)
             End If
         End If
+        If Not myPic1 Is Nothing Then myPic1.Dispose()
+        If Not myPic2 Is Nothing Then myPic2.Dispose()
         ' After the loop i is one past the last row, so the next page resumes at the following
         ' row.
         antRaderITavla = i - 1
