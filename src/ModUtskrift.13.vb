@@ -74,7 +74,7 @@ Partial Module ModUtskrift
             Dim tillägg As String = ""
             If msg = "text2" Then tillägg = "2"
 
-            printFont = aFont
+            If msg = "text2" Then printFont2 = aFont Else printFont = aFont
             Dim farliInst As String = ""
             Dim pos As Integer
             pos = InStr(1, InstallTavla.Text, ":", CompareMethod.Text)
