@@ -52,7 +52,7 @@ Partial Module ModUtskrift
         Spara_Inst("Print", "rubcentr", InstallTavla.chkRubCentr.Checked.ToString, "Install")
 
         ' The point is replaced with a comma so line spacing is stored with a comma decimal
-        ' separator. After CInt rounding, a value below 0.5 becomes "0,5" and one above 5 becomes
+        ' separator. A value below 0.5 after CInt rounding becomes "0,5", and one above 5 becomes
         ' "5".
         Dim rad As String = InstallTavla.radAvst.Text
         Dim kommaPos As Integer = InStr(1, rad, ".", CompareMethod.Text)
@@ -60,7 +60,7 @@ Partial Module ModUtskrift
             Mid$(rad, kommaPos, 1) = ","
         End If
         If CInt(rad) < 0.5 Then rad = "0,5"
-        If CInt(rad) > 5 Then rad = "5"
+        If CDbl(rad) > 5 Then rad = "5"
         Spara_Inst("Print", "radAvst", rad, "Install")
 
         Spara_Inst("Print", "liggande", InstallTavla.radioLiggande.Checked.ToString, "Install")
@@ -139,13 +139,15 @@ Partial Module ModUtskrift
             End If
             ' The height is capped at 100 for Ansedel and Gårdstavla and at 70 for the other
             ' picture charts. For example, 120 is saved as 70 for Antavla.
-            Dim bildhojd As Integer = InstallTavla.txtBildhojd.Text
-            If tavla = Ansedel Or tavla = Gårdstavla Then
-                If bildhojd > 100 Then bildhojd = 100
-            Else
-                If bildhojd > 70 Then bildhojd = 70
+            If IsNumeric(InstallTavla.txtBildhojd.Text) Then
+                Dim bildhojd As Integer = InstallTavla.txtBildhojd.Text
+                If tavla = Ansedel Or tavla = Gårdstavla Then
+                    If bildhojd > 100 Then bildhojd = 100
+                Else
+                    If bildhojd > 70 Then bildhojd = 70
+                End If
+                Spara_Inst(tavla, "bildhojd", bildhojd, "Install")
             End If
-            Spara_Inst(tavla, "bildhojd", bildhojd, "Install")
         End If
 
         ' Only Antavla and Stamtavla have a box height.
