@@ -38,8 +38,8 @@ Partial Module ModUtskrift
         Else
             startText = Delstr
         End If
-        If startText = rad Then
-            Lista = rad
+        If startText = Delstr Then
+            Lista = Delstr
             startText = ""
         End If
 
@@ -85,6 +85,7 @@ Partial Module ModUtskrift
                 radTemp = Mid(Delstr, start_ + 1, slut - start_)
                 start_ += Len(radTemp) + 1
 
+                flagg = False
                 If Right(radTemp, 1) = "-" Then
                     radTemp = Left(radTemp, Len(radTemp) - 1)
                     flagg = True
@@ -93,7 +94,7 @@ Partial Module ModUtskrift
                 pNamn = TavleRad_Notis(pn, radTemp, rad, cn)
 
                 ' Strips the heading from the found note, e.g. "Död 1820" with heading "Död" gives
-                ' "1820". flagg is never reset inside the loop.
+                ' "1820". flagg is set anew for each note code.
                 If flagg Then pNamn = Trim(Mid(pNamn, Len(radTemp) + 1))
 
             ElseIf del3 = "far" Or del3 = "mor" Then
@@ -222,7 +223,7 @@ Partial Module ModUtskrift
             ElseIf del1 = "t" Then
                 ' Table code form "tX:Y": X is one digit, Y runs from the colon to the next space.
                 ' Nothing is output when table X does not exist.
-                eslut = InStr(Len(startText) + 1, Delstr, ":", vbTextCompare)
+                eslut = InStr(start_ + 1, Delstr, ":", vbTextCompare)
                 slut = InStr(eslut, Delstr, " ", vbTextCompare)
                 If slut = 0 Then slut = Len(Delstr) + 1
                 If slut < eslut Then slut = InStr(eslut, Delstr, " ", vbTextCompare)
@@ -462,8 +463,8 @@ Partial Module ModUtskrift
             moStart = InStr(1, rad, "[mor", vbTextCompare)
 
             ' A code that directly follows the other, as in "[mor[far", is ignored.
-            If fStart = moStart + 4 Then fStart = 0
-            If moStart = fStart + 4 Then moStart = 0
+            If moStart > 0 And fStart = moStart + 4 Then fStart = 0
+            If fStart > 0 And moStart = fStart + 4 Then moStart = 0
 
             If fStart > 0 Or moStart > 0 Then
                 ' [far reads person mon and [mor reads rc. The text after each code, up to the
