@@ -211,7 +211,8 @@ Partial Module ModUtskrift
         Else
             If typ = 7 Then
                 If typ2 Then
-                    datum = $"{RomerskaTal(CLng(Val(Left$(datum_år, pos - 1))))}/{RomerskaTal(CLng(Val(Mid$(datum_år, pos + 1))))}"
+                    pos = InStr(datum, "/")
+                    datum = $"{RomerskaTal(CLng(Val(Left$(datum, pos - 1))))}/{RomerskaTal(CLng(Val(Mid$(datum, pos + 1))))}"
                 Else
                     datum = RomerskaTal(CLng(Val(datum_år)))
                 End If
@@ -392,6 +393,7 @@ Partial Module ModUtskrift
                     antFamPar = FamiljeNr(sokPers, tMake, cn)
                     For i = 0 To antFamPar - 1
                         If MakeNr(tMake(i), sokPers, cn) = sokMake Then
+                            sokPerson2 = tMake(i)
                             Exit For
                         End If
                     Next
