@@ -57,7 +57,7 @@ Partial Module ModUtskrift
                 linjeRad = linje
             ElseIf InStr(1, tavRad(ii), "[BMake", vbTextCompare) > 0 Then
                 'Hanteras tillsammans med föregående rad
-            ElseIf InStr(1, tavRad(ii), "[B", vbTextCompare) > 0 Then
+            ElseIf InStr(1, tavRad(ii), "[B", vbTextCompare) > 0 And InStr(1, tavRad(ii), "[Barn", vbTextCompare) <= 0 Then
                 If InStr(1, tavRad(ii), "[BX", vbTextCompare) > 0 Then
                     Barn_Till_Foraldrar = True
                 End If
@@ -83,6 +83,7 @@ Partial Module ModUtskrift
         For ii = 0 To labc '9 jan2001 4 sep 2003, sep 2004
             If tavRad(ii) <> "" Then
                 bRad += 1
+                If ii = radAnfortext Then radAnfortext = bRad
                 tavRad(bRad) = tavRad(ii)
                 tavRadStil(bRad) = tavRadStil(ii)
                 tavRadFarg(bRad) = tavRadFarg(ii)
@@ -481,10 +482,10 @@ Partial Module ModUtskrift
                             mNr = MakeNr(MakMak(MakeMakeNr), bNr, cn)
                             If mNr > 0 Then
                                 mak = TavleRad(mNr, MakMak(MakeMakeNr), MakeRad, cn, 0)
-                                If TavleTyp = "Html" Then mak = Html_Lankning(MakeRad, mak, bNr)
+                                If TavleTyp = "Html" Then mak = Html_Lankning(MakeRad, mak, mNr)
                                 mak = ind & sindr & mak
                                 If mak <> "" Then RäknaRader(mak, ii)
-                                If mFarg(antalRader) = 0 Then mFarg(antalRader) = 0
+                                If mFarg(antalRader) = 0 Then mFarg(antalRader) = fargNr
                                 mFont(antalRader) = 1
                             End If
                         Next
@@ -654,7 +655,9 @@ Partial Module ModUtskrift
             Loop
             Red2.Close()
         End If
-        If ordn = 1 Then
+        If ordn = 0 Then
+            syskonFöre = 0 : syskonEfter = 0
+        ElseIf ordn = 1 Then
             syskonFöre = 0 : If antal > 1 Then syskonEfter = bf_nr(ordn + 1) Else syskonEfter = 0
         ElseIf ordn = antal Then
             syskonFöre = bf_nr(ordn - 1) : syskonEfter = 0
