@@ -226,11 +226,13 @@ ErrorHandler:
         Dim temp4 As String = ""
         Dim temp1 As String = ""
         Dim texten As String
+        Dim textRad As Boolean = False
         r = startRad + 1
         Do
             strFam = tavRad(r)
             If strFam <> "]" And strFam <> "Slut familj]" Then
                 rubrik = ""
+                textRad = False
                 Vpos = InStr(1, strFam, "[")
                 If (InStr(1, strFam, "[B", CompareMethod.Text) > 0 Or InStr(1, strFam, "barn", CompareMethod.Text) > 0) And InStr(1, strFam, "[Bet", CompareMethod.Text) = 0 Then
                     ' A line containing "barn" is only stored as the heading. It is printed later
@@ -253,6 +255,7 @@ ErrorHandler:
                         Vpos = InStr(1, strFam, "[", CompareMethod.Text)
                         If Vpos = 0 Then Vpos = InStr(1, strFam, "{", CompareMethod.Text)
                         If Vpos > 0 Then temp1 = Microsoft.VisualBasic.Left(strFam, Vpos - 1)
+                        If InStr(1, strFam, "[vtext", CompareMethod.Text) > 0 Then Vpos = InStr(1, strFam, "[vtext", CompareMethod.Text) + 1
                         If IsNumeric(Microsoft.VisualBasic.Mid(strFam, Vpos + 5, 1)) Then
                             AntRader = CInt(Microsoft.VisualBasic.Mid(strFam, Vpos + 5, 1))
                         Else
@@ -273,6 +276,7 @@ ErrorHandler:
                             If mFarg(CInt(antalRader)) = 0 Then mFarg(CInt(antalRader)) = grundfargNr3 'Punktskrift, Tomrader
                             mFont(CInt(antalRader)) = 2
                         Loop
+                        textRad = True
                     Else
                         kolon = InStr(1, strFam, "[nr", CompareMethod.Text)
                         If kolon > 0 Then
@@ -293,13 +297,15 @@ ErrorHandler:
                             End If
                         End If
                     End If
-                    RäknaRader(CStr(rubrik), r)
-                    If kolon > 0 Then 'Bara en förälder
-                        If mFarg(CInt(antalRader)) = 0 Then mFarg(CInt(antalRader)) = grundfargNr3 'Punktskrift,föräl.-puntsk
-                        mFont(CInt(antalRader)) = 2
-                    Else
-                        If mFarg(CInt(antalRader)) = 0 Then mFarg(CInt(antalRader)) = grundfargNr2 'Punktskrift,föräldr.utom pkrift
-                        mFont(CInt(antalRader)) = 2
+                    If Not textRad Then
+                        RäknaRader(CStr(rubrik), r)
+                        If kolon > 0 Then 'Bara en förälder
+                            If mFarg(CInt(antalRader)) = 0 Then mFarg(CInt(antalRader)) = grundfargNr3 'Punktskrift,föräl.-puntsk
+                            mFont(CInt(antalRader)) = 2
+                        Else
+                            If mFarg(CInt(antalRader)) = 0 Then mFarg(CInt(antalRader)) = grundfargNr2 'Punktskrift,föräldr.utom pkrift
+                            mFont(CInt(antalRader)) = 2
+                        End If
                     End If
                 End If
             End If
@@ -461,21 +467,21 @@ ErrorHandler:
                     d = CStr(CDbl(d) - 1)
                     m = CStr(FrMan - KdMan + 12)
 
-                    If KdDag > FrDag Then 'Men on Dagen är mindre än födelsedagen
+                    If KdDag > FrDag And FrDag > 0 Then 'Men on Dagen är mindre än födelsedagen
                         m = CStr(CDbl(m) - 1)
                     End If
                 ElseIf KdMan < FrMan Then
                     m = CStr(FrMan - KdMan)
-                    If KdDag > FrDag Then 'Men on Dagen är mindre än födelsedagen
+                    If KdDag > FrDag And FrDag > 0 Then 'Men on Dagen är mindre än födelsedagen
                         m = CStr(CDbl(m) - 1)
                     End If
                 ElseIf KdMan = FrMan Then
                     ' Same month but an earlier day: one year less and 11 months.
-                    If KdDag > FrDag Then
+                    If KdDag > FrDag And FrDag > 0 Then
                         d = CStr(CDbl(d) - 1)
                     End If
                     m = CStr(0)
-                    If KdDag > FrDag Then
+                    If KdDag > FrDag And FrDag > 0 Then
                         m = CStr(11)
                     End If
                 End If
