@@ -81,7 +81,7 @@ Partial Module ModUtskrift
             Next iLuker
             ' Only this frame type draws a title rule. It is skipped when there is no title and on
             ' SolfjaderNr 4 sheets 2 and 3.
-            If Rubrik = "" Or (SolfjaderNr = 4 And SidNr > 1) Then Return RamHojd
+            If Rubrik = "" Or (SolfjaderNr = 4 And SidNr > 1) Then myPen.Dispose() : Return RamHojd
             Dim vridenRamUtanRubrik As Boolean = False
             ' A rubovanram setting of exactly True suppresses the rule below the title.
             vridenRamUtanRubrik = (Hamta_Inst("Print", "rubovanram", "Install") = "True")
@@ -427,7 +427,7 @@ Partial Module ModUtskrift
             e.Graphics.DrawRectangle(myPen, x1 - RamMatt, y1 - RamMatt, bredd + 2 * RamMatt, hojd + 2 * RamMatt)
         ElseIf RamTyp = "Trianglar" Then
             iLuker2 = RamAntal
-            For antalRutor = 1 To iLuker2 + 2
+            For antalRutor = 1 To iLuker2 + 1
                 ' The top triangles have their right angle at (xStart, y1) and point up and left.
                 ' The bottom row is shifted RamMatt / 2 left and points down and right.
                 xStart = x1 + (bredd / iLuker2) * (antalRutor - 1)
@@ -694,6 +694,7 @@ Partial Module ModUtskrift
 
         End If
         ' Unmatched frame types reach here with RamHojd 0.
+        myPen.Dispose()
         Return RamHojd
     End Function
 End Module
