@@ -141,19 +141,17 @@ Partial Module ModUtskrift
             info_str = ProgNamn & " "
         End If
 
-        Dim nuStr As String
         ' Now is read once, so the date and time come from the same instant.
-        nuStr = Now.ToString
+        Dim nuTid As DateTime = Now
         If Hamta_Inst("Print", "datum", "Install") = "" Or Hamta_Inst("Print", "datum", "Install") = "True" Then
             Dim dat_str As String
-            ' The date is taken as the first ten characters of the current-culture string. The
-            ' time is everything after the separator at position 11.
-            dat_str = Left(nuStr, 10)
+            ' The date and time are taken in the current culture's short date and long time formats.
+            dat_str = nuTid.ToShortDateString
             info_str = info_str & dat_str & " "
         End If
         If Hamta_Inst("Print", "klock", "Install") = "True" Then
             Dim kl_str As String
-            kl_str = Mid(nuStr, 12)
+            kl_str = nuTid.ToLongTimeString
             info_str = info_str & kl_str & " "
         End If
         If Hamta_Inst("Print", "databas", "Install") = "True" Then
