@@ -14,6 +14,7 @@ ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         Dim myFont As System.Drawing.Font
         Dim rad, relInr As Integer
         Dim myBrush_Renamed As System.Drawing.SolidBrush
+        Dim rubrikBrush As System.Drawing.SolidBrush = Nothing
         Dim font_Renamed As System.Drawing.Font
         Dim radhojd As Single
         Dim LEDx_M, LEDr As Integer
@@ -111,7 +112,8 @@ ByVal e As System.Drawing.Printing.PrintPageEventArgs)
                 If UBound(mm) >= rad Then
 
                     If rad = 1 Then
-                        myBrush_Renamed = New System.Drawing.SolidBrush(printRubrikFontColor)
+                        If rubrikBrush Is Nothing Then rubrikBrush = New System.Drawing.SolidBrush(printRubrikFontColor)
+                        myBrush_Renamed = rubrikBrush
                         font_Renamed = printFont
                     ElseIf mmFarg(rad) = 2 Then     'Huvudpersoner
                         myBrush_Renamed = defaultBrush
@@ -253,7 +255,7 @@ ByVal e As System.Drawing.Printing.PrintPageEventArgs)
                                     If rad - antRaderITavla >= linesPerPage - 1 Then
                                         For No = 0 To UBound(yForts)
                                             If yForts(No) = SidNr Then
-                                                delY2 = LEDx_M
+                                                delY2 = LEDx_M + No * deltaIndr
                                                 e.Graphics.DrawLine(myPen, delY2, y1 + rubHojd, delY2, y2)
                                                 yForts(No) = SidNr + 1
                                             End If
@@ -303,6 +305,8 @@ ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         Next
 
         cn.Close()
+        myFont.Dispose()
+        If rubrikBrush IsNot Nothing Then rubrikBrush.Dispose()
         ' After the For loop, rad is one past the last row, so the next page starts right after
         ' this one.
         antRaderITavla = rad - 1
