@@ -474,7 +474,7 @@ Partial Module ModUtskrift
 
 
             If i < 4 Then
-                lrHoj = (lrHoj / (2 - (i * 0.15 * lRadrymd)))
+                lrHoj = (lrHoj / 2) - (i * 0.15 * lRadrymd)
             End If
 
             'minns att vid ett nummer i svensk relas är de fyra första lodräta
