@@ -19,6 +19,8 @@ Partial Module ModUtskrift
         On Error Resume Next
         Dim myBrush22 As System.Drawing.SolidBrush
         Dim printFont22 As System.Drawing.Font
+        Dim nyBrush As System.Drawing.SolidBrush = Nothing
+        Dim nyFont As System.Drawing.Font = Nothing
 
         Dim i5 As Integer
         Dim txt2 As String
@@ -134,7 +136,8 @@ Partial Module ModUtskrift
 
         ' ===============================
         If (AktTavla = Antavla And gen = 1 And irad1 + irad2 = 0) Or gen = 0 Then
-            myBrush22 = New System.Drawing.SolidBrush(printRubrikFontColor)
+            nyBrush = New System.Drawing.SolidBrush(printRubrikFontColor)
+            myBrush22 = nyBrush
             printFont22 = printFont
 
             ' This can only be true for gen 0, since the Antavla branch requires both irad values
@@ -169,7 +172,8 @@ Partial Module ModUtskrift
                     If fontStil = "Bold, Italic" Then Myfontstil = FontStyle.Italic Or FontStyle.Bold
                 End If
 
-                printFont22 = New System.Drawing.Font(myFont, CSng(myFontStor * 0.7), Myfontstil)
+                nyFont = New System.Drawing.Font(myFont, CSng(myFontStor * 0.7), Myfontstil)
+                printFont22 = nyFont
             End If
         ElseIf gen Mod 2 <> 0 Then
             ' Odd generations use the second brush and font here. The Stamtavla box uses them for
@@ -201,6 +205,9 @@ Partial Module ModUtskrift
 
             e.Graphics.DrawString(utrad, printFont22, myBrush22, myRect, sFormat)
         End If
+        If Not nyBrush Is Nothing Then nyBrush.Dispose()
+        If Not nyFont Is Nothing Then nyFont.Dispose()
+        sFormat.Dispose()
 
     End Sub
 
@@ -367,9 +374,12 @@ Partial Module ModUtskrift
 
         Dim m_nr() As Long
         Dim f_nr() As Long
+        Dim m_pos() As Integer
+        Dim pos As Integer
 
         ReDim m_nr(0)
         ReDim f_nr(0)
+        ReDim m_pos(0)
 
         Dim p1 As Integer
         Dim i As Integer
@@ -419,16 +429,19 @@ Partial Module ModUtskrift
                 If m_ID > 0 Then
                     If UBound(m_nr) < i Then
                         ReDim Preserve m_nr(i)
+                        ReDim Preserve m_pos(i)
                     End If
                     m_nr(i) = m_ID
+                    m_pos(i) = pos
                     i = i + 1
                 End If
+                pos = pos + 1
             Loop
 
             '##########################################################
             i = 0
 
-            ' The index restarts so that marriage numbers line up with m_nr.
+            ' The index restarts so that marriage numbers keep their list positions.
             Do While fLista <> ""
                 p1 = InStr(1, fLista, ",", CompareMethod.Text)
                 If p1 > 0 Then
@@ -438,19 +451,18 @@ Partial Module ModUtskrift
                     f_ID = CLng(fLista)
                     fLista = ""
                 End If
-                If f_ID > 0 Then
-                    If UBound(f_nr) < i Then
-                        ReDim Preserve f_nr(i)
-                    End If
-                    f_nr(i) = f_ID
-                    i = i + 1
+                If UBound(f_nr) < i Then
+                    ReDim Preserve f_nr(i)
                 End If
+                If f_ID > 0 Then f_nr(i) = f_ID
+                i = i + 1
             Loop
             '##########################################################
         End If
 
         Dim myBrush22 As System.Drawing.SolidBrush
         Dim printFont22 As System.Drawing.Font
+        Dim nyBrush As System.Drawing.SolidBrush = Nothing
 
         Dim sFormat As New System.Drawing.StringFormat( _
         StringFormatFlags.NoClip)
@@ -493,7 +505,8 @@ Partial Module ModUtskrift
             printFont22 = DocPP_SkrivRad_pFont(tRadStil, "")
 
         ElseIf gen = 0 Then
-            myBrush22 = New System.Drawing.SolidBrush(printRubrikFontColor)
+            nyBrush = New System.Drawing.SolidBrush(printRubrikFontColor)
+            myBrush22 = nyBrush
             printFont22 = printFont
         ElseIf gen Mod 2 = 0 Then
             myBrush22 = myBrush2
@@ -510,10 +523,10 @@ Partial Module ModUtskrift
         For k = 0 To l
             text2 = tavRad(k)
             text3 = TavleRad(Math.Abs(pn), 0, text2, cn, 0)
-            If text3 <> "" Then utrad = utrad & text3 & Chr(13) & Chr(10)
             If k = 0 And pn < 0 Then
-                utrad = utrad & " " & fosterbarnText
+                text3 = text3 & " " & fosterbarnText
             End If
+            If text3 <> "" Then utrad = utrad & text3 & Chr(13) & Chr(10)
         Next k
 
         ' Tar automatiskt med make/maka samt barn.
@@ -521,7 +534,8 @@ Partial Module ModUtskrift
             ' With an empty mLista, m_nr still holds one 0, so this runs once with id 0.
             For indx = 0 To UBound(m_nr)
                 m_ID = m_nr(indx)
-                f_ID = f_nr(indx)
+                f_ID = 0
+                If m_pos(indx) <= UBound(f_nr) Then f_ID = f_nr(m_pos(indx))
                 For k = mFord To UBound(tavRad)
                     text2 = tavRad(k)
                     ' Drops the first five characters, the length of "[make".
@@ -537,6 +551,8 @@ Partial Module ModUtskrift
             e.Graphics.DrawString(utrad, printFont22, myBrush22, myRect, sFormat)
 
         End If
+        If Not nyBrush Is Nothing Then nyBrush.Dispose()
+        sFormat.Dispose()
 
     End Sub
 
