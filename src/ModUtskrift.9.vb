@@ -59,6 +59,9 @@ Partial Module ModUtskrift
             ReDim gårdsBilder(0)
             ReDim gårdsText(0)
             antalGårdar = DocPP_Ortstavla_Innehåll(bildBool, InLasText, gårdsBilder, gårdsText)
+            TotTextHojd = 45
+            If bildBool AndAlso Hamta_Inst(AktTavla, "bildhojd", "Install") <> Nothing Then TotTextHojd = Hamta_Inst(AktTavla, "bildhojd", "Install")
+            TotTextHojd = TotTextHojd / 2.54 * 10
 
             'Här bearbetas ortstexten i tavlan och delas upp i rader som får plats på sidans bredd
             text1 = InLasText
@@ -82,6 +85,11 @@ Partial Module ModUtskrift
                     'Ta bort tecken tills raden får plats och slutar vid mellanslag eller punkt
                     Do Until e.Graphics.MeasureString(radBrytText, printFont).Width <= vidd And
                         (Right(radBrytText, 1) = " " Or Right(radBrytText, 1) = ".")
+                        If i <= 1 Then
+                            i = DocPP_HårdBrytning(textTemp2, printFont, vidd, e)
+                            radBrytText = Left(textTemp2, i)
+                            Exit Do
+                        End If
                         'minska antal tecken
                         i = i - 1
                         radBrytText = Left(textTemp2, i)
@@ -209,6 +217,8 @@ Partial Module ModUtskrift
                         ' high at height 177 gives width 265.
                         BildBredd = (TotTextHojd / utBild.Height * utBild.Width)
                         e.Graphics.DrawImage(utBild, RadVar, ObjVar, BildBredd, TotTextHojd)
+                        utBild.Dispose()
+                        utBild = Nothing
                     End If
                 End If
             End If
@@ -228,6 +238,11 @@ Partial Module ModUtskrift
                     'Ta bort tecken tills raden får plats och slutar vid mellanslag eller punkt
                     Do Until e.Graphics.MeasureString(radBrytText, printFont2).Width <= deltaX And
                         (Right(radBrytText, 1) = " " Or Right(radBrytText, 1) = ".")
+                        If j <= 1 Then
+                            j = DocPP_HårdBrytning(text1, printFont2, deltaX, e)
+                            radBrytText = Left(text1, j)
+                            Exit Do
+                        End If
                         'minska antal tecken
                         j = j - 1
                         radBrytText = Left(text1, j)
@@ -261,6 +276,15 @@ Partial Module ModUtskrift
         Next
 
     End Sub
+
+    Private Function DocPP_HårdBrytning(ByVal text As String, ByVal fnt As Font, ByVal maxBredd As Single,
+                                        ByVal e As PrintPageEventArgs) As Integer
+        Dim n As Integer = Len(text)
+        Do While n > 1 AndAlso e.Graphics.MeasureString(Left(text, n), fnt).Width > maxBredd
+            n = n - 1
+        Loop
+        Return n
+    End Function
 
     ''' <summary>
     ''' Fixar ihop en gård med dess bild och text
@@ -307,10 +331,10 @@ Partial Module ModUtskrift
         Dim cBas1 As New OleDb.OleDbConnection(ConnString(""))
         cBas1.Open()
 
-        ' LIKE with % on both sides also returns places whose name merely contains Ortnamn.
-        Dim ortstr As String = "SELECT * FROM [" & tb(17) & "] WHERE [ort] LIKE ? ORDER BY [gard]"
+        ' The place must match Ortnamn exactly.
+        Dim ortstr As String = "SELECT * FROM [" & tb(17) & "] WHERE [ort] = ? ORDER BY [gard]"
         Dim befSql2 As New OleDb.OleDbCommand(ortstr, cBas1)
-        befSql2.Parameters.AddWithValue("@ort", "%" & Ortnamn & "%")
+        befSql2.Parameters.AddWithValue("@ort", Ortnamn)
         Dim SortAr() As String
         Dim Rad As OleDbDataReader
         ReDim SortAr(0)
@@ -359,10 +383,10 @@ Partial Module ModUtskrift
     ''' <param name="e"></param>
     Private Sub DocPP_Gårdstavla(ByVal x1 As Integer, ByVal x2 As Integer, ByVal y1 As Integer, ByVal y2 As Integer, ByVal e As PrintPageEventArgs)
         On Error Resume Next
-        Dim visaBild As Boolean
-        Dim myBild As Bitmap = Nothing
-        Dim tavHojd As Integer
-        Dim tavVidd As Integer
+        Static visaBild As Boolean
+        Static myBild As Bitmap = Nothing
+        Static tavHojd As Integer
+        Static tavVidd As Integer
         Dim ort As String
         Dim gård As String
 
@@ -371,6 +395,10 @@ Partial Module ModUtskrift
             deltaY = printFont.GetHeight(e.Graphics) * radAvst
             gård = Text_Refgard(0).Text
             ort = Text_Refgard(1).Text
+            visaBild = False
+            myBild = Nothing
+            tavHojd = 0
+            tavVidd = 0
 
 
             DocPP_GårdstavlaInnehåll(deltaY, gård, ort, visaBild, myBild, tavHojd, tavVidd)
