@@ -350,6 +350,11 @@ Partial Module ModUtskrift
         End If
         ' The pen is drawn in rutFarg. ramFarg and linjeFarg are kept separately and are not
         ' applied to it here.
+        If myPen IsNot Nothing Then myPen.Dispose()
+        If myBrush IsNot Nothing Then myBrush.Dispose()
+        If myBrush2 IsNot Nothing Then myBrush2.Dispose()
+        If myBrushMarkering IsNot Nothing Then myBrushMarkering.Dispose()
+        If defaultBrush IsNot Nothing Then defaultBrush.Dispose()
         myPen = New Pen(rutFarg)
         myBrush = New SolidBrush(printFontColor)
         myBrush2 = New SolidBrush(printFontColor2)
@@ -404,9 +409,9 @@ Partial Module ModUtskrift
         Document = New PrintDocument
         previewDialog.Document = Document
         Document.DefaultPageSettings.Landscape = (modAktuellPerson.Hamta_Inst("Print", "liggande", "Install") = "True")
-        ' MdiParent is set before Show or ShowDialog. A standalone print keeps the dialog as a
+        ' MdiParent is set before Show. A standalone or modal print keeps the dialog as a
         ' top-level window.
-        If Not FriståendeUtskrift Then
+        If Not FriståendeUtskrift And Not ModalUtskrift Then
             previewDialog.MdiParent = My.Forms.MDIBranero
         End If
         ' ShowDialog blocks until the preview closes, so every setting has to be in place before
@@ -436,7 +441,7 @@ Partial Module ModUtskrift
     End Sub
 
     Private Sub HtmlMouseDown(sender As Object, e As MouseEventArgs)
-        On Error Resume Next
+        On Error GoTo Fel
         Dim sparaDialog As New SaveFileDialog
         ' The HTML folder is looked up only while it is still empty. After that, the stored value
         ' is reused.
@@ -454,6 +459,11 @@ Partial Module ModUtskrift
             Dim filNamn As String = sparaDialog.FileName
             modHtml.OK_Html_Direkt(Nothing, AktTavla, pnAktTavla, filNamn)
         End If
+        sparaDialog.Dispose()
+        Exit Sub
+Fel:
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+        If sparaDialog IsNot Nothing Then sparaDialog.Dispose()
     End Sub
 
     Private Sub HtmlMassMouseDown(sender As Object, e As MouseEventArgs)
