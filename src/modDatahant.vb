@@ -513,7 +513,7 @@ Module modDatahant
 
             ' A foster child may only be reordered inside the family it already belongs to.
             If barn1 < 0 Or barn2 < 0 Then
-                If mor1 <> mor2 Then Exit Sub
+                If mor1 <> mor2 Then cn.Close() : Exit Sub
             End If
 
             ' Order of steps: remove the child's row, close the gap in the old family's order
@@ -547,7 +547,7 @@ Module modDatahant
                 mor2 = CLng(dropLabel.Tag)
             End If
 
-            If barn1 < 0 Then If mor1 <> mor2 Then Exit Sub     ' fosterbarn
+            If barn1 < 0 Then If mor1 <> mor2 Then cn.Close() : Exit Sub     ' fosterbarn
 
             TaBortPostUrTabell(tb(7), pf(0), barn1, cn) ' Tar bort nuvarande raden,
             NumreraOmBarn(mor1, cn)                             ' räknar om barnnumren
@@ -598,6 +598,7 @@ Module modDatahant
             If Left(dragLabel.Name, 4) = "Make" Then
                 intNr = Mid(dragLabel.Name, 5)
                 mor1 = vRuta(intNr).Tag     ' familjenummer för drag-familjen
+                If dragLabel.Parent Is AktuellPersonK Then mor1 = vRutaK(intNr).Tag
             ElseIf Left(dragLabel.Name, 6) = "Familj" Then
                 mor1 = dragLabel.Tag
             End If
@@ -637,7 +638,7 @@ Module modDatahant
 
             cn.Open()
 
-            If FamNrFöräldrar(barn1, cn, 0) <> 0 Then Exit Sub              ' redan i barn-tabellen
+            If FamNrFöräldrar(barn1, cn, 0) <> 0 Then cn.Close() : Exit Sub              ' redan i barn-tabellen
 
             ' The drop child's family and order number; the new child takes that position.
             mor2 = FamNrFöräldrar(barn2, cn, intNr)
@@ -655,7 +656,7 @@ Module modDatahant
 
             cn.Open()
 
-            If FamNrFöräldrar(barn1, cn, 0) <> 0 Then Exit Sub              ' redan i barn-tabellen
+            If FamNrFöräldrar(barn1, cn, 0) <> 0 Then cn.Close() : Exit Sub              ' redan i barn-tabellen
 
             If Left(dropLabel.Name, 4) = "Make" Then
                 intNr = Mid(dropLabel.Name, 5)
@@ -695,7 +696,7 @@ Module modDatahant
 
                     ' Exits when both have the same value in field 1 of PersUppg, the field FarMor
                     ' reads as M or Q.
-                    If PersUppg(barn1, 1, cn) = PersUppg(barn2, 1, cn) Then Exit Sub
+                    If PersUppg(barn1, 1, cn) = PersUppg(barn2, 1, cn) Then cn.Close() : Exit Sub
 
                     ' Both get the new family at order 1, ahead of their existing families.
                     mor2 = NästaLedigaFamiljeNummer(cn)
@@ -706,7 +707,7 @@ Module modDatahant
                 ElseIf dragMusKnapp = MouseButtons.Right Then
                     cn.Open()
                     ' Right button: only a person who is not yet a child anywhere is passed on.
-                    If FamNrFöräldrar(barn1, cn, 0) <> 0 Then Exit Sub              ' redan i barn-tabellen
+                    If FamNrFöräldrar(barn1, cn, 0) <> 0 Then cn.Close() : Exit Sub              ' redan i barn-tabellen
                     Relation_Inmatning_Barn(barn2, barn1, cn)
                     cn.Close()       ' stänger databasanslutningen
                 End If
@@ -1067,7 +1068,7 @@ Module modDatahant
             End If
         Next
 
-        If Not textFinns Then Exit Sub      ' lämnar rutinen om ingen text har matats in
+        If Not textFinns Then cn.Close() : f.Close() : Ladda_Fadder(pn, MouseButtons.Left) : Exit Sub      ' lämnar rutinen om ingen text har matats in
 
         For i = 0 To max - 1
             If Not Text_FadNr(i).Text = "" Or Not Text_FadText(i).Text = "" Then
@@ -1609,6 +1610,7 @@ Module modDatahant
         web = Referens_Data_ID1_ID2(tabell, ID1, ID2, 3)
         msg = Referens_Data_ID1_ID2(tabell, ID1, ID2, 4)
 
+
         ' A non-empty argument replaces the value. An empty one keeps what Referens_Data_ID1_ID2
         ' returned for that column (2 image folder, 3 web, 4 text).
         If Not bildIn = "" Then bild = bildIn
@@ -1977,7 +1979,8 @@ Module modDatahant
         ' fn fills column 0 without quotes; every other value is quoted text.
         sqlTxt = "INSERT INTO " & tName & "("
         sqlTxt = sqlTxt & sqlTyp & ") VALUES ("
-        sqlTxt = sqlTxt & fn & ","
+        sqlTxt = sqlTxt & fn
+        If Not text = "" Then sqlTxt = sqlTxt & ","
         sqlTxt = sqlTxt & text
         sqlTxt = sqlTxt & ")"
 
@@ -2286,7 +2289,7 @@ Module modDatahant
                 ElseIf CInt(Dag) > 31 Then   ' ta bort orimligt tal (dag > 31)
                     Dag = ""
                 ElseIf CInt(Dag) < 10 Then       ' lägg till en nolla om dagen är ensiffrig
-                    Dag = "0" & Dag
+                    If Len(Dag) = 1 Then Dag = "0" & Dag
                 End If
 
                 If Not Dag = "" Then datum = datum & "-" & Dag      ' lägg på dagen om den finns
@@ -2819,13 +2822,13 @@ Module modDatahant
         If odr Is Nothing Then Exit Function
 
         ' Column 2 is the child's person number and column 1 the order number. A row with person 0
-        ' ends the read. Negative (foster) rows are skipped unless fosterbarn is set, and come
+        ' ends the read. Negative (foster) rows are skipped unless fosterbarn or negNr is set, and come
         ' back as absolute values unless negNr is True.
         While odr.Read
             nrTemp = odr.GetValue(2)
             If nrTemp = 0 Then
                 Exit While
-            ElseIf nrTemp < 0 And Not fosterbarn Then ' i vanligt läge hoppas fosterbarnens rader över
+            ElseIf nrTemp < 0 And Not fosterbarn And Not negNr Then ' i vanligt läge hoppas fosterbarnens rader över
             ElseIf Not nrTemp = 0 Then
                 If Not negNr Then nrTemp = Math.Abs(nrTemp)
                 j = odr.GetValue(1)

@@ -99,6 +99,13 @@ Public Class DatahanteringMerTests
                 Fosterbarn_OK(1, 4)
             End Sub)
         Assert.Equal(1L, CLng(Värde(fil, "SELECT COUNT(*) FROM Barn WHERE Familjenr = 1 AND Personnr = -4")))
+        ' A child added later rewrites the family's child rows; the foster row stays.
+        Kör(fil, "INSERT INTO Personer (Personnr, Kön, Förnamn, Efternamn) VALUES (5, 'M', 'Per', 'Berg')")
+        Ladda_Relation(4, "Sätta in relation", MouseButtons.Left)
+        Relation.optRelation1.Checked = True
+        Relation.txtPerson2.Text = "5"
+        MedSvar(Sub() Relation_OK(Relation, MouseButtons.Left), "Yes", "OK")
+        Assert.Equal({3L, 5L, -4L}, Rader(fil, "SELECT Personnr FROM Barn WHERE Familjenr = 1 ORDER BY Ordning").Select(Function(r) CLng(r(0))).ToArray())
     End Sub
 End Class
 

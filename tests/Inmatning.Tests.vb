@@ -7,8 +7,10 @@ Public Class InmatningTests
         Dim nr As String = Text_Inmat(0).Text
         Text_Inmat(3).Text = "Åsa"
         Text_Inmat(4).Text = "Berg"
+        Text_Inmat(5).Text = "1850 mars 05"
         OKForm(Inmatning, MouseButtons.Left)
         Assert.Equal("Åsa", Värde(fil, "SELECT Förnamn FROM Personer WHERE Personnr = ?", nr))
+        Assert.Equal("1850-03-05", Värde(fil, "SELECT Datum FROM Personer WHERE Personnr = ?", nr))
         Assert.Equal(CLng(nr), CLng(pRuta(0).Tag))
     End Sub
 
