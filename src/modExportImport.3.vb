@@ -395,6 +395,7 @@ Partial Module modExportImport
             cmd = New OleDbCommand(str, cn)
             rdr = cmd.ExecuteReader
             While rdr.Read
+                cpn = 0
                 cpn = rdr.GetValue(2).ToString
                 ' Column 2 of tb(7) holds the child's person number, and 0 is skipped.
                 If cpn <> 0 Then ExportGedTxtFil("1 CHIL @I" & cpn & "@", "")
@@ -407,7 +408,7 @@ Partial Module modExportImport
         If IsFormOpen(Export) Then
             Export.lblAktion.Text = "Familj " & ant_fam & "  (Famnr: " & fn & ")"
         ElseIf IsFormOpen(FrAnnan) Then
-            FrAnnan.lblAktion.Text = "Person " & ant_per & "  (Personnr: " & cpn & ")"
+            FrAnnan.lblAktion.Text = "Familj " & ant_fam & "  (Famnr: " & fn & ")"
         End If
         Application.DoEvents()
     End Sub
@@ -430,7 +431,7 @@ Partial Module modExportImport
         m_part1 = 0
         m_part2 = 0
 
-        sql = "SELECT * FROM " & tb(6) & " WHERE " & vf(0) & " = " & fn
+        sql = "SELECT * FROM [" & tb(6) & "] WHERE [" & vf(0) & "] = " & fn
         cmd = New OleDbCommand(sql, cn)
         rdr = cmd.ExecuteReader()
 
