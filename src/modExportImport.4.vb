@@ -112,9 +112,8 @@ Partial Module modExportImport
                 TxtRad = ""
                 Ref = ""
                 ant_rfg += 1
-                ' Farm records use the same "@W" prefix counter style as web pages but with their
-                ' own counter, ant_rfg.
-                ExportGedTxtFil("0 @W" & ant_rfg & "@ REFG", "")
+                ' Farm records use their own "@G" prefix and their own counter, ant_rfg.
+                ExportGedTxtFil("0 @G" & ant_rfg & "@ REFG", "")
                 ExportGedTxtFil("1 NAME", tb(17))
                 Gard = Trim(myData(0).ToString)
                 Ort = Trim(myData(1).ToString)
@@ -446,7 +445,7 @@ Partial Module modExportImport
         refn = ""
 
         ' NOTE overwrites an id taken from REFW. The "2 CON" prefix matches both CONC and CONT,
-        ' which are appended without a line break.
+        ' and CONT lines are appended after a line break.
         For a = 1 To antRad - 1
             ' Kolla först ut refnr som används som nyckel i andra tabeller
             refn = rad(a)
@@ -461,6 +460,7 @@ Partial Module modExportImport
                 id = Mid(refn, 8)
             End If
             If Left(refn, 5) = "2 CON" Then
+                If Left(refn, 6) = "2 CONT" Then id = id & vbCrLf
                 id = id & Mid(refn, 8)
             End If
         Next
@@ -511,6 +511,7 @@ Partial Module modExportImport
                 txt = Mid(refn, 8)
             End If
             If Left(refn, 5) = "2 CON" Then
+                If Left(refn, 6) = "2 CONT" Then txt = txt & vbCrLf
                 txt = txt & Mid(refn, 8)
             End If
         Next
@@ -618,9 +619,9 @@ Partial Module modExportImport
             End If
         Next
 
-        ' Farm and place are each checked on their own. A timestamp is appended when both values
-        ' exist anywhere in the table, even in different rows.
-        If FinnsITabellBegrepp(tabell, "Gard", gard, cn) And FinnsITabellBegrepp(tabell, "Ort", txt, cn) Then
+        ' Farm and place are checked together. A timestamp is appended when one row already
+        ' holds both values.
+        If FinnsGardOchOrt(tabell, gard, txt, cn) Then
             gard = gard & " " & Now()
         End If
 
@@ -629,5 +630,13 @@ Partial Module modExportImport
             ant_rfg += 1
         End If
     End Sub ' Import_Ged_GARD
+
+    Private Function FinnsGardOchOrt(ByVal tabell As String, ByVal gard As String, ByVal ort As String, ByVal cn As OleDbConnection) As Boolean
+        Using cmd As New OleDbCommand("SELECT COUNT(*) FROM [" & tabell & "] WHERE [Gard] = ? AND [Ort] = ?", cn)
+            cmd.Parameters.AddWithValue("?", gard)
+            cmd.Parameters.AddWithValue("?", ort)
+            Return CInt(cmd.ExecuteScalar()) > 0
+        End Using
+    End Function ' FinnsGardOchOrt
 
 End Module
