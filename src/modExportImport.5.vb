@@ -53,7 +53,8 @@ Partial Module modExportImport
 
         If FinnsITabellBegrepp(tabell, taggNamn, rubrik, cn) = True Then
             ' A title already in the table gets the current date and time appended.
-            rubrik = rubrik & " " & Now
+            Dim tillägg As String = " " & Now
+            rubrik = VB.Left(rubrik, Math.Max(0, 100 - Len(tillägg))) & tillägg
         End If
 
         ' Nothing is stored or counted without both title and note text.
