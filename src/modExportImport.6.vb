@@ -272,7 +272,7 @@ Partial Module modExportImport
                 Dim gpNo As String = ""
 
                 radnr2 = radnr
-                If rad(radnr2 + 1) = "2 TYPE INDI" And rad(radnr2 + 2) = "2 RELA Godparent" Then
+                If radnr2 + 2 < antRad AndAlso rad(radnr2 + 1) = "2 TYPE INDI" AndAlso rad(radnr2 + 2) = "2 RELA Godparent" Then
                     'Rad 1 = "1 ASSO @I234@", Rad 2 = "2 TYPE INDI", Rad 3 = "2 RELA Godparent"
                     gpNo = Trim(Mid(rad(radnr2), 7))
                     If Left$(gpNo, 2) = "@I" Then gpNo = Mid(gpNo, 3)
@@ -281,7 +281,7 @@ Partial Module modExportImport
 
                     gpNo = ""
                     radnr2 = radnr2 + 3 'Loopa framåt i gedcom-indata-raden
-                    While radnr2 <= antRad AndAlso Left$(rad(radnr2), 1) = "2"
+                    While radnr2 < antRad AndAlso Left$(rad(radnr2), 1) = "2"
                         Part2 = Left$(rad(radnr2), 6)
                         Title = Trim$(Mid$(rad(radnr2), 7))
                         If Part2 = "2 NOTE" Or Part2 = "2 CONT" Then
@@ -498,6 +498,7 @@ Partial Module modExportImport
                 End If
 
                 Faktarad = 0
+                ReDim xrad(0)
                 If XtabellNamn <> "" Then
                     If radnr + 1 < antRad Then
                         radnr2 = radnr + 1
@@ -527,8 +528,8 @@ Partial Module modExportImport
                     GedSättInText(tb(4), pn, InfoText, cn)
                 End If
 
-            ElseIf Part2 = "1 OCCU" Or Part2 = "1 EDUC" Or Part2 = "1 TITL" Or Part2 = "1 CONF" Or Part2 = "1 DIV" Or
-                    Part2 = "1 ADR" Or Part2 = "1 ADDR" Or Part2 = "1 IMMI" Or Part2 = "1 EMIG" Or Part2 = "1 SOUR" Or
+            ElseIf Part2 = "1 OCCU" Or Part2 = "1 EDUC" Or Part2 = "1 TITL" Or Part2 = "1 CONF" Or Part1 = "1 DIV" Or
+                    Part1 = "1 ADR" Or Part2 = "1 ADDR" Or Part2 = "1 IMMI" Or Part2 = "1 EMIG" Or Part2 = "1 SOUR" Or
                     Part2 = "1 MEDI" Or Part2 = "1 EVEN" Or Part2 = "1 ITEM" Or Part2 = "1 MISC" Then
 
                 'Dessa ska in som notiser
