@@ -93,13 +93,13 @@ Partial Module modExportImport
 		sats = sats & CStr(pn) & ","
 		For i = 1 To 17 '0 är pn som redan skrivits
 			If pUppg(i) <> "" Then
-				pUppg(i) = pUppg(i).Replace("'", "''")
-				' Length is measured after quotes are doubled. The full text is logged in LFText
+				' Length is measured before quotes are doubled. The full text is logged in LFText
 				' before it is cut to the column width.
 				If Len(pUppg(i)) > CInt(LängdPF(i)) Then
 					LFText = LFText & vbCrLf & "Person " & CStr(pn) & " Lång text: " & pUppg(i)
 					pUppg(i) = Left(pUppg(i), CInt(LängdPF(i)))
 				End If
+				pUppg(i) = pUppg(i).Replace("'", "''")
 				sats = sats & "'" & pUppg(i) & "',"
 			End If
 		Next i
@@ -152,11 +152,11 @@ Partial Module modExportImport
 			For i = 1 To 4 + delVuppg
 				If vUppg(i) <> "" Then
 					FiltVuppg = FiltVuppg & Tb(i) & ","
-					vUppg(i) = modDatahant.KollaFnuttar(vUppg(i))
 					If Len(vUppg(i)) > CInt(LängdVF(i)) Then
 						LFText = LFText & vbCrLf & "Vigsel " & CStr(fn) & " Lång text: " & vUppg(i)
 						vUppg(i) = Left(vUppg(i), CInt(LängdVF(i)))
 					End If
+					vUppg(i) = modDatahant.KollaFnuttar(vUppg(i))
 					sats = sats & "'" & vUppg(i) & "',"
 				End If
 			Next i
@@ -327,11 +327,11 @@ Partial Module modExportImport
 
                 modUnderhall.FältnamnTabellUnderH(DBName, ModCreateDbase.tb(3), tbNot, tfNot, langdNot, cn)
 
-                notis = KollaFnuttar(notis)
                 ' Notes are cut to the text column width without being logged.
                 If Len(notis) > CDbl(langdNot(2)) Then
                     notis = Left(notis, CInt(langdNot(2)))
                 End If
+                notis = KollaFnuttar(notis)
                 Xt = "INSERT INTO [" & tb(3) & "]([" & tbNot(0) & "],[" & tbNot(1) & "],[" & tbNot(2) & "])"
                 Xt = Xt & " VALUES(" & pn & "," & CStr(antNot) & ",'" & notis & "')"
                 Dim cmd As OleDbCommand = New OleDbCommand(Xt, cn)
@@ -515,8 +515,11 @@ Partial Module modExportImport
                             End If
                         End If
                     Else
-                        ' Full import: the parent number is not renumbered here, and only the
-                        ' parent's extra level-2 lines are kept as person text.
+                        ' Full import: the parent number is renumbered when renumbering is on, and
+                        ' only the parent's extra level-2 lines are kept as person text.
+                        If Omnumrera Then
+                            pn = NyttPnr(pn)
+                        End If
                         For nr = i + 1 To antRad - 1
                             If Left(rad(nr), 1) <> "2" Then
                                 Exit For
