@@ -47,6 +47,7 @@ Partial Module modExportImport
                 End If
             End If
         End If
+        txtd = Trim(txtd)
 
         ' Without a slash, the date is "YYYY-MM-DD" or "YYYYMMDD": "1850-03-07" and "18500307"
         ' both become "07 MAR 1850".
