@@ -261,7 +261,11 @@ Partial Module modExportImport
         ' A start below the next free number would reuse existing person numbers, so the copy is
         ' abandoned before any file is touched.
         If numStartP > 0 Then
-            If numStartP < nästa_pNr Then Exit Sub
+            If numStartP < nästa_pNr Then
+                FrAnnan.lblAktion.Text = "Startnumret är lägre än nästa lediga personnummer " & nästa_pNr
+                MDIBranero.Cursor = Cursors.Default
+                Exit Sub
+            End If
         End If
 
         ' From here until the restore below, DBName and the table names point at the other
@@ -462,7 +466,7 @@ Partial Module modExportImport
         If Export.chkAnor.Checked Or Export.chkAttlingar.Checked Then
             Genul = CInt(Export.UpDGenerationer.Value) '>0
             AvgNr1 = CInt(pers)
-            If AvgNr1 > 0 Or Genul > 0 Then
+            If AvgNr1 > 0 And Genul > 0 Then
                 If Export.chkAnor.Checked Then
                     nDelning = 3 'ansedla
                     ReDim p_nr(0), f_nr(0), g_nr(0) 'tar bort eventuell gammal vektor med värden
@@ -471,6 +475,10 @@ Partial Module modExportImport
                     nDelning = 4 'Ättlingar
                     NMangd = StamPers(AvgNr1, Genul + 1, cn, 0)
                 End If
+            Else
+                cn.Close()
+                MDIBranero.Cursor = Cursors.Default
+                Exit Sub
             End If
 
         Else
