@@ -257,7 +257,12 @@ Partial Module modFilhant
                 Else
                     bText = bString
                 End If
+                Err.Clear()
                 My.Computer.FileSystem.CopyFile(DBase, bText + DBName, True)
+                If Err.Number <> 0 Then
+                    MsgBox("Säkerhetskopiering till " & bText & " misslyckades." & vbCrLf & Err.Description, MsgBoxStyle.Exclamation, ProgTitle)
+                    Err.Clear()
+                End If
             Loop Until pos = 0
         End If
 
