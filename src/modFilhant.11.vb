@@ -330,7 +330,7 @@ Partial Module modFilhant
             Inmatning_PopUpMenu(XTab1, iLabel, cMenuStripX1, antal, Namn10)
 
         ElseIf f Is XTab2 Then
-            If Lab_XFält2(iTop).Text = "Ordnings" Then Exit Sub
+            If Lab_XFält2(iTop).Text = "Ordning" Then Exit Sub
             iTypNr = 2
             antal = Inmatning_PopUp_Top10(XTab2, tbx(iTypNr), iTop, Namn10)
 
