@@ -68,7 +68,7 @@ Partial Module modFilhant
         Ladda_InmatBox_Blank(tabell, musKnapp, multiline)
 
         With InmatBox
-            .Text &= ": Bilder"
+            .Text = .Name & ": Bilder"
             lblInmatBox(0).Text = "Inmatning Bilder"
             ' The trailing 2 is the only data difference from Ladda_InmatBox_Webben, which passes
             ' 3.
@@ -88,7 +88,7 @@ Partial Module modFilhant
         Ladda_InmatBox_Blank(tabell, musKnapp, multiline)
 
         With InmatBox
-            .Text &= ": Webben"
+            .Text = .Name & ": Webben"
             lblInmatBox(0).Text = "Inmatning webadresser"
             Dim data_sträng As String = Referens_Data_ID1_ID2(tabell, Text_Refgard(0).Text, Text_Refgard(1).Text, 3)
             txtInmatBox(0).Text = data_sträng
