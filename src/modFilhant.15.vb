@@ -146,7 +146,7 @@ Partial Module modFilhant
                     ElseIf Right(KnappNamn, 14) = "TaBortBokmärke" Then
                         WebadressTaBort(Frm)
                     ElseIf Right(KnappNamn, 5) = "Local" Then
-                        HyperJump("Notepad.exe" & cmbWebFönster.Text)
+                        HyperJump("Notepad.exe " & cmbWebFönster.Text)
                     End If
                 ElseIf Right(KnappNamn, 5) = "Spara" Then
                     If Frm Is FriText Then
