@@ -199,6 +199,8 @@ Partial Module modFilhant
 
         If dr = vbYes Then
 
+            Err.Clear()
+
             If typ = "tabortperson" Then
 
                 Import_Angra(fam1, AnPersonCN)
@@ -262,7 +264,7 @@ Partial Module modFilhant
                 ' Zero entries in the list are skipped and do not use up a position, so the
                 ' restored children are numbered 1, 2, 3 and so on without gaps. For example,
                 ' "5,0,9," restores 5 as child 1 and 9 as child 2.
-                Do
+                Do Until medmera = ""
                     parsenr = InStr(1, medmera, ",", CompareMethod.Text)
                     utombnr = CLng(Left(medmera, parsenr - 1))
                     medmera = Trim(Mid(medmera, parsenr + 1))
@@ -270,15 +272,15 @@ Partial Module modFilhant
                         bNr1 = bNr1 + 1
                         SättInNyFamiljIBarntabell(fam1B, bNr1, utombnr, AnPersonCN)
                     End If
-                Loop Until medmera = ""
+                Loop
 
                 tCtl = 0
-                Do
+                Do Until tCtl = 4 Or nyText = ""
                     tCtl = tCtl + 1
                     parsenr = InStr(nyText, ";;")
                     listaMak(tCtl) = Left(nyText, parsenr - 1)
                     nyText = Mid(nyText, parsenr + 2)
-                Loop Until tCtl = 4 Or nyText = ""
+                Loop
 
                 SättInNyVigselIVigselTabell(fam1B, listaMak, nyText, AnPersonCN, False)
 
@@ -315,6 +317,9 @@ Partial Module modFilhant
             End If
 
 
+            Dim ångraFel As Integer = Err.Number
+            Dim ångraFelText As String = Err.Description
+
             ' When fam1 is 0, the main view is not refreshed.
             If fam1 > 0 Then VisaPerson(AktuellPerson, fam1, AnPersonCN)
 
@@ -322,7 +327,11 @@ Partial Module modFilhant
             ' before the undo.
             If IsFormOpen(AktuellPersonK) Then AktuellPersonK.Close()
 
-            ÅngraNolla()
+            If ångraFel = 0 Then
+                ÅngraNolla()
+            Else
+                MsgBox(ångraFelText, MsgBoxStyle.Exclamation, avText)
+            End If
 
         End If
 
