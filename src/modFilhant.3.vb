@@ -311,7 +311,7 @@ Partial Module modFilhant
         Dim ny As String = cmbWebFönster.Text
         Dim nyAdress As String = ""
         '
-        For varv = 0 To cmbWebFönster.Items.Count - 1
+        For varv = cmbWebFönster.Items.Count - 1 To 0 Step -1
             '
             If ny = cmbWebFönster.Items(varv).ToString Then
                 cmbWebFönster.Items.RemoveAt(varv)
