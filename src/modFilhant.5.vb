@@ -196,7 +196,7 @@ Partial Module modFilhant
                     .lblGenerationer.Width = CInt(.lblGenerationer.Width * winSize)
                     .lblGenerationer.Height = CInt(.lblGenerationer.Height * winSize)
                     .chkAna.Left = .txtGenerationer.Left : .chkAna.Top = .txtGenerationer.Top + .txtGenerationer.Height + 6
-                    .chkAna.Width = CInt(.chkAna.Width * winSize) : .chkAna.Height = CInt(.panSokning.Height * winSize)
+                    .chkAna.Width = CInt(.chkAna.Width * winSize) : .chkAna.Height = CInt(.chkAna.Height * winSize)
                     .chkÄttling.Left = .chkAna.Left + .chkAna.Width + 10 : .chkÄttling.Top = .chkAna.Top
                     .chkÄttling.Width = CInt(.chkÄttling.Width * winSize) : .chkÄttling.Height = CInt(.chkÄttling.Height * winSize)
                     .chkIngifte.Left = .chkÄttling.Left + .chkÄttling.Width + 10 : .chkIngifte.Top = .chkAna.Top
@@ -384,7 +384,7 @@ Partial Module modFilhant
             RefGardListView.Height = f.ClientRectangle.Height - RefGardListView.Top
             RefGardListView.Width = f.ClientRectangle.Width
             RefGardListView.Columns(1).Width = RefGardListView.Columns(0).Width
-            RefGardListView.Columns(2).Width = f.ClientRectangle.Width - RefGardListView.Columns(1).Width - 3
+            RefGardListView.Columns(2).Width = f.ClientRectangle.Width - RefGardListView.Columns(0).Width - RefGardListView.Columns(1).Width - 3
         ElseIf f Is RefWeb Then
             RefWebListView.Height = f.ClientRectangle.Height - RefWebListView.Top
             RefWebListView.Width = f.ClientRectangle.Width
