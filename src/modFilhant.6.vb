@@ -72,7 +72,7 @@ Partial Module modFilhant
             For i = 0 To UBound(Text_skapaX, 1)
                 Text_skapaX(i).Width = f.ClientRectangle.Width - Text_skapaX(i).Left
             Next
-            f.Height = txtInmatning(UBound(Text_skapaX, 1)).Top + txtInmatning(UBound(Text_skapaX, 1)).Height + f.Height - f.ClientRectangle.Height
+            f.Height = Text_skapaX(UBound(Text_skapaX, 1)).Top + Text_skapaX(UBound(Text_skapaX, 1)).Height + f.Height - f.ClientRectangle.Height
 
 
         ElseIf f Is Notis Or f.Name = "Notiser" Then
