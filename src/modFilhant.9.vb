@@ -71,16 +71,16 @@ Partial Module modFilhant
 					famNr = CLng(vRuta(0).Tag)
 				Case "Person3"
 					fNamn = "Farfar"
-					famNr = FamNrFöräldrar(CLng(pRuta(1).Tag), aConn, 0)
+					famNr = FamNrFöräldrar(CLng(pRut(1).Tag), aConn, 0)
 				Case "Person4"
 					fNamn = "Farmor"
-					famNr = FamNrFöräldrar(CLng(pRuta(1).Tag), aConn, 0)
+					famNr = FamNrFöräldrar(CLng(pRut(1).Tag), aConn, 0)
 				Case "Person5"
 					fNamn = "Morfar"
-					famNr = FamNrFöräldrar(CLng(pRuta(2).Tag), aConn, 0)
+					famNr = FamNrFöräldrar(CLng(pRut(2).Tag), aConn, 0)
 				Case "Person6"
 					fNamn = "Mormor"
-					famNr = FamNrFöräldrar(CLng(pRuta(2).Tag), aConn, 0)
+					famNr = FamNrFöräldrar(CLng(pRut(2).Tag), aConn, 0)
 			End Select
 		ElseIf InStr(1, pLabel.Name.ToString, "Make", CompareMethod.Text) > 0 Then
 			fNamn = pLabel.Name
@@ -148,12 +148,14 @@ Partial Module modFilhant
 		kön = "M"
 		körAlls = True
 
-		If pRuta(0).Tag Is Nothing Or pRuta(0).Tag Is "" Then
-		Else
-			apPn = CLng(pRuta(0).Tag)
-			If AktPers Is AktuellPersonK Then
+		If AktPers Is AktuellPersonK Then
+			If pRutaK(0).Tag Is Nothing Or pRutaK(0).Tag Is "" Then
+			Else
 				apPn = CLng(pRutaK(0).Tag)
 			End If
+		ElseIf pRuta(0).Tag Is Nothing Or pRuta(0).Tag Is "" Then
+		Else
+			apPn = CLng(pRuta(0).Tag)
 		End If
 		kandPn = apPn
 		' Without a current person, only a new main person can be entered.
