@@ -491,7 +491,12 @@ Partial Module modFilhant
 			filename = dialog.FileName
 			' get utf8 encoding
 			encode = System.Text.Encoding.UTF8
+			Err.Clear()
 			content = System.IO.File.ReadAllText(filename, encode)
+			If Err.Number <> 0 Then
+				MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+				Exit Sub
+			End If
 			' Content wird als Text abgefüllt
 			FriTextText.Text = content
 			FriText.Text = "Text: " & filename
@@ -522,7 +527,11 @@ Partial Module modFilhant
 		If dialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
 			filename = dialog.FileName
 			encode = System.Text.Encoding.UTF8
+			Err.Clear()
 			My.Computer.FileSystem.WriteAllText(filename, FriTextText.Text, False, encode)
+			If Err.Number <> 0 Then
+				MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+			End If
 		End If
 	End Sub
 
