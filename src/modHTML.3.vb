@@ -27,7 +27,7 @@ Partial Module modHtml
             Infotext = DocPP_BlankInfo()
 
             FileUt.WriteLine("<FONT SIZE= 1 COLOR=" & ramFarg & "><B>" & _
-            "<DIV Class=binfo>" & Infotext & "<DIV>" & _
+            "<DIV Class=binfo>" & Infotext & "</DIV>" & _
             "</B></FONT>")
         End If
 
@@ -184,7 +184,6 @@ Partial Module modHtml
 
                 FileUt.WriteLine(rad)
                 rad = "</TD></TR>"
-                FileUt.WriteLine(rad)
                 FileUt.WriteLine(rad)
 
             End If
