@@ -98,6 +98,9 @@ Partial Module modHtml
                     Cells = "<FONT COLOR=" & Fontfarg1 & ">" & Cells & "</FONT>"
                     FileUt.WriteLine(Cells & "<BR>")
                     Orten = Mid(Orten, r + 2)
+                Else
+                    FileUt.WriteLine("<FONT COLOR=" & Fontfarg1 & ">" & Orten & "</FONT><BR>")
+                    Orten = ""
                 End If
             End While
             FileUt.WriteLine("<BR><BR>")
@@ -117,13 +120,14 @@ Partial Module modHtml
                     ' Scales the width to the fixed height of 187 and keeps the aspect ratio. For
                     ' example, an 800x600 picture gives 187 / 600 * 800 = 249.
                     Bild_Bredd = CInt(Text_Bredd / MyPic.Height * MyPic.Width)
+                    MyPic.Dispose()
                     Bildfilnamn = inBildFil(i)
                     ' Keeps only the part after the last backslash, so C:\a\b.jpg becomes b.jpg.
-                    ' The copy into HtmlArkiv lets the page refer to it by that bare name.
+                    ' The copy into the page's folder lets the page refer to it by that bare name.
                     While InStr(1, Replace(Bildfilnamn, "/", "\"), "\", CompareMethod.Text) <> 0
                         Bildfilnamn = Mid(Bildfilnamn, 2)
                     End While
-                    FileCopy(inBildFil(i), HtmlArkiv & Bildfilnamn)
+                    FileCopy(inBildFil(i), Left(Filen, InStrRev(Replace(Filen, "/", "\"), "\")) & Bildfilnamn)
                     FileUt.WriteLine("<IMG SRC='" & Bildfilnamn & "' TITLE='" & Bildfilnamn & "' WIDTH=" & Bild_Bredd & " HEIGHT=" & Text_Bredd & " align=top>")
                 Else
                     ' Without a picture, 13 <br> lines (j = 0 to 12) keep the left cell roughly as
@@ -142,11 +146,12 @@ Partial Module modHtml
                     If inBildFil(i + 1) <> "" Then
                         MyPic = New Bitmap((inBildFil(i + 1)).Replace("\", "/"))
                         Bild_Bredd = CInt(Text_Bredd / MyPic.Height * MyPic.Width)
+                        MyPic.Dispose()
                         Bildfilnamn = inBildFil(i + 1)
                         While InStr(1, Replace(Bildfilnamn, "/", "\"), "\", CompareMethod.Text) <> 0
                             Bildfilnamn = Mid(Bildfilnamn, 2)
                         End While
-                        FileCopy(inBildFil(i + 1), HtmlArkiv & Bildfilnamn)
+                        FileCopy(inBildFil(i + 1), Left(Filen, InStrRev(Replace(Filen, "/", "\"), "\")) & Bildfilnamn)
                         FileUt.WriteLine("<IMG SRC='" & Bildfilnamn & "' TITLE='" & Bildfilnamn & "' WIDTH=" & Bild_Bredd & " HEIGHT=" & Text_Bredd & " align=top>")
                     End If
                     FileUt.WriteLine("</TD>")
