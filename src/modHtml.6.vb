@@ -152,8 +152,12 @@ Partial Module modHtml
         ' The heading is split at the first "[". With Rubrik "Family [x]", RubrikText is "Family "
         ' and rubrikHtml is "[x]". rubrikHtml is passed to TavleRad for each person.
         pos = InStr(1, ModUtskrift.Rubrik, "[", CompareMethod.Text)
-        If pos > 0 Then RubrikText = Left(ModUtskrift.Rubrik, pos - 1)
-        rubrikHtml = Mid(ModUtskrift.Rubrik, pos)
+        If pos > 0 Then
+            RubrikText = Left(ModUtskrift.Rubrik, pos - 1)
+            rubrikHtml = Mid(ModUtskrift.Rubrik, pos)
+        Else
+            RubrikText = ModUtskrift.Rubrik
+        End If
 
         'Funktionen behöver ha två aktuella personer. En Akt har enbart en Aktuell person men funktionen skall skriva ut två.
 
@@ -200,6 +204,12 @@ Partial Module modHtml
         'Familjerna i varje kolumn 1 et disjunkt intervall
         'Det kan vara fler Familjer, men följande koden stöder enbart två - en för varie kolumn
         For i = iFam1_start To iFam1_slut - 1
+            If UBound(ModUtskrift.m) < i Then
+                ReDim Preserve ModUtskrift.m(i)
+                ReDim Preserve ModUtskrift.mFarg(i)
+                ReDim Preserve ModUtskrift.mStil(i)
+                ReDim Preserve ModUtskrift.mFont(i)
+            End If
             ModUtskrift.mFarg(i) = aFarg1(i)
             ModUtskrift.mStil(i) = aStil1(i)
             ModUtskrift.mFont(i) = aFont1(i)
@@ -336,7 +346,7 @@ Partial Module modHtml
                     Dim BildText As String = Trim(Hämta_BildText(Math.Abs(pn), 1))
                     FileUt.WriteLine("<TABLE CLASS=2 ALIGN=RIGHT BGCOLOR=E0E0E0 WIDTH=" & ImgBredd & ">")
                     FileUt.WriteLine("<TR><TD>")
-                    FileUt.WriteLine("<IMG SRC='" & imgNamn & "' TITLE='" & BildText & "' WIDTH=" & ImgBredd & " HEIGHT=" & ImgHöjd & ">")
+                    FileUt.WriteLine("<IMG SRC='" & imgNamn & "' TITLE='" & System.Net.WebUtility.HtmlEncode(BildText) & "' WIDTH=" & ImgBredd & " HEIGHT=" & ImgHöjd & ">")
                     FileUt.WriteLine("</TD></TR>")
                     FileUt.WriteLine("<TR><TD ALIGN=center>")
                     FileUt.WriteLine(BildText)
