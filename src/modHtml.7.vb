@@ -178,7 +178,7 @@ Partial Module modHtml
             End If
         Next y
 
-        If Hamta_Inst(AktTavla, "register", "Install") = "True" Then
+        If Hamta_Inst(tavla, "register", "Install") = "True" Then
             Dim PersTextList(0) As String
             Dim ant_pers As Integer = OK_Html_DoldaListanPers_PlockaUt()
             FileUt.WriteLine("<P><P><HR><P>Personer (" & ant_pers & ")<P>")
