@@ -494,6 +494,7 @@ Partial Module modHtml
                 FileCopy(sColP_path, HtmlArkiv & sColP_file)
             End If
             FileUt.WriteLine("<CENTER><IMG SRC='" & sColP_file & "' TITLE='" & "' WIDTH=" & CStr(bwidth) & " HEIGHT=" & CStr(bhojd) & "></CENTER>")
+            colp_tav.Dispose()
         Else
             ' Without a picture, CInt(bhojd / 10) - 1 line breaks stand in for it. A height of 187
             ' gives 18 and a height of 0 gives none.
@@ -526,7 +527,7 @@ Partial Module modHtml
         formattext = ""
         For sp = 0 To UBound(tavRad)
             formattext = ""
-            fn = 0
+            fn = f_nr(ix)
             If InStr(1, tavRad(sp), "[V", CompareMethod.Text) > 0 Then
                 If Vigsel = 0 And (ix Mod 2) <> 0 Then fn = 0
                 If Vigsel = 1 And (ix Mod 2) = 0 Then fn = 0
