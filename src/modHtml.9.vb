@@ -155,7 +155,8 @@ Partial Module modHtml
             Dim filnamn As String = dlg.FileName
             Htmlspec.txtFilnamn.Text = filnamn
             ' HtmlArkiv changes only when the dialog returns OK.
-            HtmlArkiv = Htmlspec.txtFilnamn.Text
+            HtmlArkiv = Path.GetDirectoryName(filnamn)
+            If Right(HtmlArkiv, 1) <> "\" Then HtmlArkiv = HtmlArkiv & "\"
         End If
     End Sub
 End Module
