@@ -162,7 +162,7 @@ Module modImportText
                 ' give 50 each at 0, 50, 100, 150. Texts start at "Vigsel 1", matching lblnr − 6.
                 iOffset = iOffset / antVig
 
-                For i = 7 To antVig + 7
+                For i = 7 To antVig + 6
                     kRuta(i).Width = iOffset
                     kRuta(i).Top = iHöjd * 2
                     kRuta(i).Left = iOffset * (i - 7)
@@ -414,7 +414,10 @@ Module modImportText
         ' Stops without a message when the chosen start lies below the next free number, since
         ' persons below that may exist.
         If numStartP > 0 Then
-            If numStartP < NästaLedigaPersonNummer(cn, True) Then Exit Sub
+            If numStartP < NästaLedigaPersonNummer(cn, True) Then
+                cn.Close()
+                Exit Sub
+            End If
         End If
 
         cn.Close()
@@ -504,7 +507,7 @@ Module modImportText
                 Do Until Microsoft.VisualBasic.Left(lRad, 1) <> Chr(9) And Microsoft.VisualBasic.Left(lRad, 1) <> Chr(10) And Microsoft.VisualBasic.Left(lRad, 1) <> Chr(12) And Microsoft.VisualBasic.Left(lRad, 1) <> Chr(13)
                     lRad = Microsoft.VisualBasic.Mid(lRad, 2)
                 Loop
-                Do Until Microsoft.VisualBasic.Right(lRad, 1) <> Chr(9) And Microsoft.VisualBasic.Right(lRad, 1) <> Chr(10) And Microsoft.VisualBasic.Left(lRad, 1) <> Chr(12) And Microsoft.VisualBasic.Right(lRad, 1) <> Chr(13)
+                Do Until Microsoft.VisualBasic.Right(lRad, 1) <> Chr(9) And Microsoft.VisualBasic.Right(lRad, 1) <> Chr(10) And Microsoft.VisualBasic.Right(lRad, 1) <> Chr(12) And Microsoft.VisualBasic.Right(lRad, 1) <> Chr(13)
                     lRad = Microsoft.VisualBasic.Left(lRad, Microsoft.VisualBasic.Len(lRad) - 1)
                 Loop
                 lRad = Trim(lRad)
@@ -553,7 +556,7 @@ Module modImportText
                     Do Until Microsoft.VisualBasic.Left(lRad, 1) <> Chr(9) And Microsoft.VisualBasic.Left(lRad, 1) <> Chr(10) And Microsoft.VisualBasic.Left(lRad, 1) <> Chr(12) And Microsoft.VisualBasic.Left(lRad, 1) <> Chr(13)
                         lRad = Microsoft.VisualBasic.Mid(lRad, 2)
                     Loop
-                    Do Until Microsoft.VisualBasic.Right(lRad, 1) <> Chr(9) And Microsoft.VisualBasic.Right(lRad, 1) <> Chr(10) And Microsoft.VisualBasic.Left(lRad, 1) <> Chr(12) And Microsoft.VisualBasic.Right(lRad, 1) <> Chr(13)
+                    Do Until Microsoft.VisualBasic.Right(lRad, 1) <> Chr(9) And Microsoft.VisualBasic.Right(lRad, 1) <> Chr(10) And Microsoft.VisualBasic.Right(lRad, 1) <> Chr(12) And Microsoft.VisualBasic.Right(lRad, 1) <> Chr(13)
                         lRad = Microsoft.VisualBasic.Left(lRad, Microsoft.VisualBasic.Len(lRad) - 1)
                     Loop
                     lRad = Trim(lRad)
@@ -822,7 +825,7 @@ Module modImportText
                 Else
                     InmatProcSättInFamilj(P_Data, tRubrik, ant_fam, ant_pers, True, cn_Text)
                 End If
-                If FörstaPerson = 0 Then FörstaPerson = CLng(P_Data(0))
+                If FörstaPerson = 0 Then FörstaPerson = CLng(P_Data(6))
 
             End If
 
@@ -833,6 +836,7 @@ Module modImportText
 
         VisaPerson(AktuellPerson, FörstaPerson, cn_Text)
         cn_Text.Close()
+        inString.Close()
 
         If VBLäge Then
             pTme = DateAndTime.Timer
@@ -1560,6 +1564,7 @@ Module modImportText
                 cmd.Parameters.AddWithValue("Namn", ff & "")
                 rdr = cmd.ExecuteReader
                 If rdr.Read Then Kön = rdr.GetValue(1).ToString
+                rdr.Close()
                 ' A hit ends the loop by emptying Förnamn. Kön is reset each pass, and the loop
                 ' runs at most 11 passes.
                 If Kön = "M" Or Kön = "F" Then Förnamn = ""
@@ -1894,6 +1899,7 @@ Module modImportText
                     M_Data(3) = Microsoft.VisualBasic.Trim(Microsoft.VisualBasic.Mid(F_Data(11 + (mf)), help_ned + 1))
                 Else
                     M_Data(3) = Microsoft.VisualBasic.Trim(F_Data(11 + (mf)))
+                    M_Data(4) = ""
                 End If
 
                 ' Kollar om förkortat dotternamn förekommer
@@ -1908,7 +1914,7 @@ Module modImportText
                 '-------------------------------------------------------------------------
                 SattInPersonUppgifterIPersonTabell(CLng(M_Data(0)), M_Data, cn, True)
 
-                ant_fam = ant_fam + 1
+                If m_ned = 3 Then ant_fam = ant_fam + 1
 
                 If listimport Then
                     ImportText.lblAktion.Text = tb(6) & " Nr: " & CStr(ant_fam) _
@@ -2028,7 +2034,7 @@ Module modImportText
         ' Only the first person of a renumbered import gets numStartP; all later ones get the next
         ' free number.
         If Pnr = 0 Then
-            If ant_pers = 0 And Omnumrera = True Then
+            If ant_pers = 0 And antPers = 0 And Omnumrera = True Then
                 Pnr = numStartP
             Else
                 Pnr = NästaLedigaPersonNummer(cn, True)
@@ -2809,8 +2815,8 @@ Module modImportText
 
                         F_Data(1) = man
                         F_Data(2) = kvinna
-                    ElseIf IsNumeric(Trim(Microsoft.VisualBasic.Mid(aRad, 1))) Or
-                    Microsoft.VisualBasic.Mid(aRad, 1) = "?" Then
+                    ElseIf IsNumeric(Trim(Microsoft.VisualBasic.Left(kvinna, 1))) Or
+                    Microsoft.VisualBasic.Left(kvinna, 1) = "?" Then
 
                         F_Data(1) = kvinna
                         F_Data(2) = man
@@ -3333,7 +3339,7 @@ Module modImportText
 
         ' Keeps the text after the first " i " of the death place.
         Pp = InStr(P_Data(13), " i ")
-        P_Data(13) = Microsoft.VisualBasic.Mid(P_Data(13), Pp + 3)
+        If Pp > 0 Then P_Data(13) = Microsoft.VisualBasic.Mid(P_Data(13), Pp + 3)
         P_Data(13) = TextHant_Kolla_Län(P_Data(13), var)
 
         If Microsoft.VisualBasic.Right(P_Data(13), 1) = "." Then
