@@ -1223,7 +1223,10 @@ Module modSlaktKartor
         For i = 1 To 10 ' räknarens värde för hur många loopar som skall ske
             For Each a_ctrl In f.Controls      ' tar varje control i kontrollsamlingen
                 If TypeOf a_ctrl Is Label Then
+                    Dim lf As Font = a_ctrl.Font
                     f.Controls.Remove(a_ctrl)
+                    a_ctrl.Dispose()
+                    If lf IsNot f.Font AndAlso lf IsNot AnorFont AndAlso lf IsNot AttlFont Then lf.Dispose()
                     a_ctrl = Nothing
                 End If
 
