@@ -296,6 +296,7 @@ Partial Module modSokning
         If txtSokChkBox(0).Checked = True Or txtSokChkBox(7).Checked = True Then
             OKSokTexter(tb(17), SokTextLViewResultat, sSökVillkor, iAntalUppgifter)
         End If
+        AvBrytSokning = False
 
         lbl_Antal_SokText.Text = CStr(iAntalUppgifter)
 
@@ -385,6 +386,8 @@ Partial Module modSokning
             Sql_Sträng = Sql_Sträng &
             "[" & tabell & "]" & "." & "[" & frSok(0) & "] = " &
             "[" & tb(1) & "]" & "." & "[" & pf(0) & "]"
+            ' I den sammansatta frågan ligger den sökta texten i kolumn 1
+            iVg = 1
 
         Else
             Sql_Sträng = "SELECT * FROM [" & tabell & "]"
@@ -712,6 +715,7 @@ Partial Module modSokning
             If AvBrytSokning Then Exit While
             Application.DoEvents()
         End While
+        AvBrytSokning = False
 
         con1.Close()
 
