@@ -33,6 +33,7 @@ Partial Module modSokning
             FamListPnr(j) = i
             j += 1
         Loop
+        If j = 0 Then FamListPnr = New Long() {}
 
         NRader = 5
         ReDim Grad_Ut(4)
@@ -242,7 +243,15 @@ Tomt:
 
             cmd = New OleDbCommand(SsatsWhere, dbConn16)
 
+            Err.Clear()
             sqlReader = cmd.ExecuteReader()
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+                dbConn16.Close()
+                SokningLViewResultatK.Visible = True
+                MDIBranero.Cursor = Cursors.Default
+                Exit Sub
+            End If
 
             Do While sqlReader.Read()
                 PNr = sqlReader.GetValue(0).ToString
@@ -315,6 +324,7 @@ Tomt:
                 utArray(ii1) = Grad_Ut(ii1)
             Next ii1
             If Htmlspec.RadioButton2.Checked Or Htmlspec.RadioButton3.Checked Then
+                MDIBranero.Cursor = Cursors.Default
                 f.Close()
                 Exit Sub
             End If
@@ -346,6 +356,7 @@ Tomt:
                     OKSokning_Lika(f)
                     Exit Sub
                 ElseIf Left(stext1, 4) = "DIST" Then
+                    MDIBranero.Cursor = Cursors.Default
                     Ladda_SokSnabb(Lab_Sok(ii), "")
                     Exit Sub
                 End If
@@ -470,7 +481,15 @@ Tomt:
             PNr = 0
 
             cmd = New OleDbCommand(SsatsWhere, dbConn14)
+            Err.Clear()
             sqlReader = cmd.ExecuteReader()
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+                dbConn14.Close()
+                If Not f.Modal Then SokningLViewResultat.Visible = True
+                MDIBranero.Cursor = Cursors.Default
+                Exit Sub
+            End If
 
             Do While sqlReader.Read()
                 PNr = sqlReader.GetValue(0).ToString
