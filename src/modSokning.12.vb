@@ -26,7 +26,7 @@ Partial Module modSokning
         Dim LenPartSok_onr As Integer
         Dim ToPartSok_onr As Integer
 
-        Dim MinHittaGrad, HittaGrad As Integer
+        Dim MinHittaGrad, HittaGrad, iMinGrad As Integer
         Dim ListColCount, ListColWidth As Integer
         Dim conn As OleDbConnection
         Dim cmd As OleDbCommand
@@ -105,11 +105,12 @@ Partial Module modSokning
                 HittaGrad = CInt(Text_Sort(pf_nr(i)).Text)
                 If HittaGrad < MinHittaGrad Then
                     MinHittaGrad = HittaGrad
+                    iMinGrad = i
                 End If
             End If
         Next i
         If MinHittaGrad = 100 Then MinHittaGrad = 0
-        onr = onr & " HAVING Count(" & sel(MinHittaGrad) & ") >= " & Grad
+        onr = onr & " HAVING Count(" & sel(iMinGrad) & ") >= " & Grad
 
         If HittaGrad > 0 Then
             'Ordningen föreligger:
@@ -324,9 +325,11 @@ Partial Module modSokning
         Dim cmd2 As OleDbCommand = New OleDbCommand(sortsq, conn)
         Dim rdr As OleDbDataReader
         Dim StrValues(0) As String
+        Err.Clear()
         conn.Open()
         rdr = cmd2.ExecuteReader()
         Do While rdr.Read
+            If Err.Number <> 0 Then Exit Do
             DbSpar = ""
             For k = 0 To j - 1
                 If UBound(StrValues) < k Then
@@ -347,6 +350,7 @@ Partial Module modSokning
                 Exit Do
             End If
             Application.DoEvents()
+            Err.Clear()
         Loop
         AvBrytSokning = False
         conn.Close()
@@ -504,7 +508,7 @@ Partial Module modSokning
             G_Sort(i) = -1
         Next i
         Ordning_Sort = 0
-        For i = 0 To upper - 1
+        For i = 0 To upper
             ScrapText = txtSort(i).Text
             tal = 0
             If ScrapText <> "" Then
