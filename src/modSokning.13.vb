@@ -114,7 +114,7 @@ Partial Module modSokning
                     progSokvag = appName + "\" + ProgNamn + ".exe"
                     ' Opens the hit in a separate program instance, with the file name and person
                     ' number as arguments. The current database stays open.
-                    Call HyperJump(progSokvag + " " + fNamn + " " + CStr(pnr))
+                    Call HyperJump(progSokvag + " " + Chr(34) + fNamn + Chr(34) + " " + CStr(pnr))
                     Exit Sub
                 End If
 
