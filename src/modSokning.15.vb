@@ -240,6 +240,7 @@ Partial Module modSokning
                                 SokInstOrt = Trim(Mid(SokInstPart, StrLength1 + 1))
                             Else
                                 SokInstFalt3 = Trim(Mid(SokInstPart, StrLength1 + 1))
+                                SokInstOrt = ""
                             End If
                             If SokInstForm = "Sokning" Then
                                 Text_Sok(Falt).Text = SokInstFalt1
@@ -420,7 +421,7 @@ Partial Module modSokning
         End If
         ' This test must come first: it catches the reversed range that SökAlg0 leaves without
         ' operators, e.g. "1850-12" gives left(field,7) LIKE '1850-12'.
-        If IsNumeric(text1) AndAlso IsNumeric(text2) AndAlso CInt(text1) > CInt(text2) Then
+        If flera2 = 0 AndAlso IsNumeric(text1) AndAlso IsNumeric(text2) AndAlso CInt(text1) > CInt(text2) Then
             slut = "left(" & fält & ",7) LIKE '" & text1 & "-" & text2 & "'"
         ElseIf text1 = "" Then
             slut = "IsNull(" & fält & ")"
