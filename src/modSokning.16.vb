@@ -69,6 +69,7 @@ Partial Module modSokning
             ' InputBox returns "" on Cancel, so cancelling stops the save.
             Si_NamnSdb = InputBox("Ange namn för sökinställningen.", AktSokForm.Name)
             If Si_NamnSdb = "" Then Return
+            If Left(FormCheck, 7) = "SokXTab" Then SI = CInt(Mid(FormCheck, 8))
         End If
 
         ' The person image stays as the fallback if ImageSökval fails, because the failed
