@@ -556,7 +556,7 @@ Partial Module modSokning
                 höjd += LänkSpace
                 Text_SokK(1).TabIndex = 4
                 SokRadioKnappK(0).TabIndex = 2
-                SokRadioKnappK(1).TabIndex = 2
+                SokRadioKnappK(1).TabIndex = 3
                 Text_SortK(1).TabIndex = 22
                 Text_UtK(1).TabIndex = 40
                 Lab_SokK(2).Top = höjd
