@@ -136,7 +136,7 @@ Partial Module modSokning
 
     'Var det endast en eller två föräldrar som hittades
     Public Sub OKSokForalder(ByVal f As Form)
-        On Error Resume Next
+        On Error GoTo Fel
 
         MDIBranero.Cursor = Cursors.WaitCursor
 
@@ -302,6 +302,12 @@ Partial Module modSokning
         f.Width = SokForLViewResultat.Left + bredd + 20 + f.Width - f.ClientRectangle.Width
         Resize_Sokning(f)
         MDIBranero.Cursor = Cursors.Default
+        Exit Sub
+Fel:
+        If cn IsNot Nothing Then cn.Close()
+        AvBrytSokning = False
+        MDIBranero.Cursor = Cursors.Default
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
 
     End Sub
 
