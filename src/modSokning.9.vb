@@ -2,7 +2,7 @@ Imports System.Data.OleDb
 Partial Module modSokning
 
     Public Sub OKSokXTab(ByVal f As Form)
-        On Error Resume Next
+        On Error GoTo SokXTabFel
         MDIBranero.Cursor = Cursors.WaitCursor
         Dim i As Integer
         Dim j As Integer
@@ -411,6 +411,11 @@ Partial Module modSokning
             f.Close()
         End If
         MDIBranero.Cursor = Cursors.Default
+        Exit Sub
+SokXTabFel:
+        MDIBranero.Cursor = Cursors.Default
+        If AnAnslut IsNot Nothing Then AnAnslut.Close()
+        MsgBox(Err.Description, MsgBoxStyle.Exclamation)
     End Sub
 
 End Module
