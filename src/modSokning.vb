@@ -320,9 +320,9 @@ Partial Module modSokning
 
     Public Sub Ladda_Sok(ByVal f As Form, ByVal musKnapp As MouseButtons)
 
-        ' Errors in any loader are swallowed and execution carries on, so a failed load shows no
-        ' message. A form that matches no branch is simply ignored.
-        On Error Resume Next
+        ' An error in any loader stops the load and its message is shown. A form that matches no
+        ' branch is simply ignored.
+        On Error GoTo Fel
 
         ' Each branch matches either an editing window or its own search window, so one call
         ' serves both. The first matching branch wins.
@@ -387,6 +387,10 @@ Partial Module modSokning
             ForsWebAdress_Lista(musKnapp)
 
         End If
+        Exit Sub
+
+Fel:
+        MessageBox.Show(Err.Description)
 
     End Sub
 
