@@ -13,6 +13,7 @@ Module modTillbehor
     Private ReadOnly helg(31) As Label
     Private ReadOnly vecka(31) As Label
     Public Sokning_Knapp(4) As ToolStripButton
+    Private fornamnJoker As ToolStripButton
     Private ReadOnly Sokning_Knapp_X(2) As ToolStripButton
     Private cmbForsam As ToolStripComboBox
     ''' <summary>
@@ -38,6 +39,7 @@ Module modTillbehor
             End If
         Else
             Sokning_Knapp(1) = NewToolStripButton(tStrip, f.Name & "_Joker", My.Resources.ResourceAna.jpgJoker, "Joker", True)
+            If f Is Fornamn Then fornamnJoker = Sokning_Knapp(1)
             Sokning_Knapp(2) = NewToolStripButton(tStrip, f.Name & "_Rensa", My.Resources.ResourceAna.jpgRensa, "Rensa", False)
             If f Is Forsamling Then 'Aktuell formulär
                 Sokning_Knapp(3) = NewToolStripButton(tStrip, f.Name & "_Webben", My.Resources.ResourceAna.jpgWWW, "Webben", False)
@@ -566,9 +568,9 @@ Module modTillbehor
             If Right(namn, 1) = "*" Then namn = Left(namn, Len(namn) - 1)
             ' Spelling is normalized first, so "Gustaf" is searched as "Gustav".
             namn = NmnNamnVarianter(namn)
-            If Sokning_Knapp(1).CheckState = CheckState.Checked Then namn = "%" & namn & "%"
+            If fornamnJoker.CheckState = CheckState.Checked Then namn = "%" & namn & "%"
             sText = Fornamn.txtText.Text
-            If Sokning_Knapp(1).CheckState = CheckState.Checked Then sText = "%" & sText & "%"
+            If fornamnJoker.CheckState = CheckState.Checked Then sText = "%" & sText & "%"
             If Fornamn.optMan.Checked Then sKön = "M"
             If Fornamn.optQvin.Checked Then sKön = "F"
             ' Only filled criteria enter the WHERE clause. Parameters are added in the same order,
@@ -1946,7 +1948,7 @@ Module modTillbehor
             CN.Open()
             SQLString = "UPDATE [Församling] SET "
             SQLString = SQLString & " [Webadress] = ?"
-            SQLString = SQLString & " WHERE [Kod] = ? AND [Församling] = ?"
+            SQLString = SQLString & " WHERE [Kod] = ? AND [Församling] LIKE ?"
             Dim DBCmd As OleDbCommand
             DBCmd = New OleDbCommand(SQLString, CN)
             DBCmd.Parameters.AddWithValue("?", Adress)
@@ -2273,7 +2275,7 @@ Module modTillbehor
                 If Sokning_Knapp(1).CheckState = CheckState.Checked Then Tx4 = "%" & Tx4 & "%"
                 SQLString = SQLString & " Orter.Ort LIKE ?"
             End If
-            SQLString = SQLString & " ORDER BY [Orter.Ort]"
+            SQLString = SQLString & " ORDER BY [Orter].[Ort]"
             Dim ID As String = ""
             Dim cn As OleDbConnection = New OleDbConnection(ConnStringTillBh)
             Dim cm As OleDbCommand
@@ -2392,14 +2394,18 @@ Module modTillbehor
                 If ortNr > 0 Then
                     Dim svar As String = InputBox(sMsg, "Ändra ort", CStr(ortNr) & "; " & kod & "; " & ort)
                     If svar = "" Then Exit Sub
-                    ForsTaBortPostUrTabell(forsTab4, "Nr", "Kod", ortNr, kod)
                     pos = InStr(1, svar, ";", vbTextCompare)
-                    ortNr = CInt(Left(svar, pos - 1))
+                    If pos = 0 Then Exit Sub
+                    Dim nyNr As Integer = 0
+                    If Not Integer.TryParse(Trim(Left(svar, pos - 1)), nyNr) Then Exit Sub
                     svar = Mid(svar, pos + 1)
                     pos = InStr(1, svar, ";", vbTextCompare)
-                    kod = Trim(Left(svar, pos - 1))
-                    ort = Trim(Mid(svar, pos + 1))
-                    ForsNyUppgiftiTabell(forsTab4, "Nr", "Kod", "Ort", ortNr, kod, ort)
+                    If pos = 0 Then Exit Sub
+                    Dim nyKod As String = Trim(Left(svar, pos - 1))
+                    Dim nyOrt As String = Trim(Mid(svar, pos + 1))
+                    ForsTaBortPostUrTabell(forsTab4, "Nr", "Kod", ortNr, kod)
+                    ForsNyUppgiftiTabell(forsTab4, "Nr", "Kod", "Ort", nyNr, nyKod, nyOrt)
+                    If ForsOrtNr(nyKod, nyOrt) = 0 Then ForsNyUppgiftiTabell(forsTab4, "Nr", "Kod", "Ort", ortNr, kod, ort)
                 End If
             End If
         End If
