@@ -122,6 +122,7 @@ Partial Module ModUtskrift
 
         myBrush = DocPP_SkrivRad_mBrush(farg)
         e.Graphics.DrawString(text, myFont, myBrush, xPosition + 5, yPosition)
+        myBrush.Dispose()
 
     End Sub
 
@@ -146,6 +147,7 @@ Partial Module ModUtskrift
 
         myBrush = DocPP_SkrivRad_mBrush(farg)
         e.Graphics.DrawString(text, myFont, myBrush, xPosition + 5, yPosition)
+        myBrush.Dispose()
 
 
     End Sub
@@ -377,7 +379,7 @@ Partial Module ModUtskrift
                             n = n - 1
                         Loop
                     ElseIf InStr(1, t, " ", CompareMethod.Text) = 0 Then 'ORDET KLAR ÄVEN OM DET HAMNAR LITE HÖGERMARGINAL. HÖGERMARGINALEN MÅSTE ALLTSÅ ÄVEN HÄR VARA STOR. VIDD1
-                        w = Mid(t, (Len(t) \ 2) + 1)
+                        w = Mid(t, (Len(t) \ 2) + 1) & w
                         t = Left(t, (Len(t) \ 2))
                     End If
                     t = RTrim(t) 'Ta bort mellanslag i slutet
@@ -555,7 +557,7 @@ Partial Module ModUtskrift
                                 n -= 1
                             Loop
                         ElseIf InStr(1, t, " ", CompareMethod.Text) = 0 Then 'ORDET KLAR ÄVEN OM DET HAMNAR LITE HÖGERMARGINAL. HÖGERMARGINALEN MÅSTE ALLTSÅ ÄVEN HÄR VARA STOR. VIDD1
-                            w = Mid(t, (Len(t) \ 2) + 1)
+                            w = Mid(t, (Len(t) \ 2) + 1) & w
                             t = Left(t, (Len(t) \ 2))
                         End If
                         t = RTrim(t) 'Ta bort mellanslag i slutet
