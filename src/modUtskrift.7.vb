@@ -42,6 +42,7 @@ Partial Module ModUtskrift
         ' whatever page 0 left, so page 0 must print first.
         If SidNr = 0 Then
             antrut = UBound(tavRad)
+            ReDim tempRad(antrut)
             lev = 0
             Do While lev <= antrut
                 If lev > UBound(tempRad) Then ReDim Preserve tempRad(lev)
@@ -481,6 +482,7 @@ Partial Module ModUtskrift
             ' file cannot be loaded, On Error Resume Next lets the page print without it.
             Dim dBild As Image = New Bitmap(filnamn.Replace("\", "/"))
             e.Graphics.DrawImage(dBild, 0, 0, sidVidd, sidHojd)
+            dBild.Dispose()
         End If
 
     End Sub
