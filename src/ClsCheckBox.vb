@@ -12,16 +12,16 @@ Public Class ClsCheckBox
 
     Public Function AddNewCheckBox() As CheckBox
         On Error Resume Next
-        Dim afanktBox As New CheckBox()
-        afanktBox.Font = defaultFont
+        Dim sistaBox As New CheckBox()
+        sistaBox.Font = defaultFont
 
-        List.Add(afanktBox)
+        List.Add(sistaBox)
 
-        HostForm.Controls.Add(afanktBox)
-        AddHandler afanktBox.CheckedChanged, AddressOf CheckedChangedHandler
+        HostForm.Controls.Add(sistaBox)
+        AddHandler sistaBox.CheckedChanged, AddressOf CheckedChangedHandler
 
-        afanktBox.Height = 18
-        Return afanktBox
+        sistaBox.Height = 18
+        Return sistaBox
     End Function
 
     ''' <summary>
@@ -52,11 +52,11 @@ Public Class ClsCheckBox
 
     Public Sub Remove()
         If Count > 0 Then
-            Dim afanktBox As CheckBox = Item(Count - 1)
-            HostForm.Controls.Remove(afanktBox)
-            RemoveHandler afanktBox.CheckedChanged, AddressOf CheckedChangedHandler
+            Dim sistaBox As CheckBox = Item(Count - 1)
+            HostForm.Controls.Remove(sistaBox)
+            RemoveHandler sistaBox.CheckedChanged, AddressOf CheckedChangedHandler
             List.RemoveAt(Count - 1)
-            afanktBox.Dispose()
+            sistaBox.Dispose()
         End If
     End Sub
 
