@@ -9,7 +9,7 @@ Partial Module ModUtskrift
 
         Dim ch, start_, slut, eslut, nr As Integer
         Dim tabNr, faltNr As Integer
-        Dim förra, Lista, radTemp, Delstr, epslilon, nrText As String
+        Dim förra, Lista, radTemp, Delstr, delstrGemen, nrText As String
         Dim pos As String = ""
         Dim klammer As String = ""
         Dim startText, pNamn As String
@@ -49,16 +49,16 @@ Partial Module ModUtskrift
             nr = 0
             pNamn = ""
 
-            epslilon = LCase(Delstr)
+            delstrGemen = LCase(Delstr)
             ' Kolla vad som gäller
-            del1 = Mid(epslilon, start_, 1)
-            del2 = Mid(epslilon, start_, 2)
-            del3 = Mid(epslilon, start_, 3)
-            del4 = Mid(epslilon, start_, 4)
-            del5 = Mid(epslilon, start_, 5)
-            del6 = Mid(epslilon, start_, 6)
-            del7 = Mid(epslilon, start_, 7)
-            del8 = Mid(epslilon, start_, 8)
+            del1 = Mid(delstrGemen, start_, 1)
+            del2 = Mid(delstrGemen, start_, 2)
+            del3 = Mid(delstrGemen, start_, 3)
+            del4 = Mid(delstrGemen, start_, 4)
+            del5 = Mid(delstrGemen, start_, 5)
+            del6 = Mid(delstrGemen, start_, 6)
+            del7 = Mid(delstrGemen, start_, 7)
+            del8 = Mid(delstrGemen, start_, 8)
 
             If del3 = "ort" Then
                 If AktTavla = Ortstavla Then
