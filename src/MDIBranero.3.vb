@@ -56,7 +56,7 @@ Partial Public Class MDIBranero
     End Sub
     Private Sub MDIBranero_ResizeEnd(sender As Object, e As System.EventArgs) Handles Me.ResizeEnd
         On Error Resume Next
-        Dim Übre As Integer = 0
+        Dim Övre As Integer = 0
         Dim Vänster As Integer = 0
 
         ' MaxSize records that the window was maximised, so the size is restored only on the first
@@ -64,7 +64,7 @@ Partial Public Class MDIBranero
         If Me.WindowState = FormWindowState.Maximized Then  'is maximised
             MaxSize = True
         ElseIf MaxSize = True Then 'transition from maximised to normal
-            Form_Oppna(Me, Übre, Vänster, 1, 1)
+            Form_Oppna(Me, Övre, Vänster, 1, 1)
             MaxSize = False
         End If
         Me.Refresh()
