@@ -42,11 +42,6 @@ Partial Module modHtml
             End If
         End If
 
-        Dim Kummun As String
-        If f Is RefGardInmat Then
-            Kummun = cmbRefGardLista.Text
-        End If
-
         '===============================================================
 
         Dim Skarp As Boolean
