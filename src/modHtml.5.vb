@@ -122,7 +122,7 @@ Partial Module modHtml
                     While InStr(1, Replace(Bildfilnamn, "/", "\"), "\", CompareMethod.Text) <> 0
                         Bildfilnamn = Mid(Bildfilnamn, 2)
                     End While
-                    FileCopy(inBildFil(i), Left(Filen, InStrRev(Replace(Filen, "/", "\"), "\")) & Bildfilnamn)
+                    FileCopy(inBildFil(i), FilKatalog(Filen) & Bildfilnamn)
                     FileUt.WriteLine("<IMG SRC='" & Bildfilnamn & "' TITLE='" & Bildfilnamn & "' WIDTH=" & Bild_Bredd & " HEIGHT=" & Text_Bredd & " align=top>")
                 Else
                     ' Without a picture, 13 <br> lines (j = 0 to 12) keep the left cell roughly as
@@ -146,7 +146,7 @@ Partial Module modHtml
                         While InStr(1, Replace(Bildfilnamn, "/", "\"), "\", CompareMethod.Text) <> 0
                             Bildfilnamn = Mid(Bildfilnamn, 2)
                         End While
-                        FileCopy(inBildFil(i + 1), Left(Filen, InStrRev(Replace(Filen, "/", "\"), "\")) & Bildfilnamn)
+                        FileCopy(inBildFil(i + 1), FilKatalog(Filen) & Bildfilnamn)
                         FileUt.WriteLine("<IMG SRC='" & Bildfilnamn & "' TITLE='" & Bildfilnamn & "' WIDTH=" & Bild_Bredd & " HEIGHT=" & Text_Bredd & " align=top>")
                     End If
                     FileUt.WriteLine("</TD>")
