@@ -32,6 +32,13 @@ Partial Module ModUtskrift
         Dim RadSlut() As String
         ReDim RadSlut(0)
 
+        ' The farms are read before the picture height is picked, so page 0 uses its own picture
+        ' flag.
+        If SidNr = 0 Then
+            ReDim gårdsBilder(0)
+            ReDim gårdsText(0)
+            antalGårdar = DocPP_Ortstavla_Innehåll(bildBool, InLasText, gårdsBilder, gårdsText)
+        End If
 
         If bildBool Then
             ' An empty setting equals Nothing in a VB string comparison, so the default of 45
@@ -56,12 +63,6 @@ Partial Module ModUtskrift
                 linesPerPage = linesPerPage - 1
                 deltaY = (hojd - rubHojd) / (linesPerPage + 1)
             End If
-            ReDim gårdsBilder(0)
-            ReDim gårdsText(0)
-            antalGårdar = DocPP_Ortstavla_Innehåll(bildBool, InLasText, gårdsBilder, gårdsText)
-            TotTextHojd = 45
-            If bildBool AndAlso Hamta_Inst(AktTavla, "bildhojd", "Install") <> Nothing Then TotTextHojd = Hamta_Inst(AktTavla, "bildhojd", "Install")
-            TotTextHojd = TotTextHojd / 2.54 * 10
 
             'Här bearbetas ortstexten i tavlan och delas upp i rader som får plats på sidans bredd
             text1 = InLasText
