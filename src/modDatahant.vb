@@ -1049,8 +1049,6 @@ Module modDatahant
         Dim fadNr As Long
         Dim fadText As String
 
-        Dim textFinns As Boolean = False
-
         If pn <= 0 Or tabell = "" Then Exit Sub
 
         max = UBound(Text_FadNr)
@@ -1060,16 +1058,8 @@ Module modDatahant
         ' person's godparents.
         Data_Tabort(pn, tabell, cn)   ' raderar tidigare data
 
-        ' Boxes 0 to UBound(Text_FadNr) - 1 are read.
-        For i = 0 To max - 1
-            If Not Text_FadNr(i).Text = "" Or Not Text_FadText(i).Text = "" Then    ' kollar om ett textuttryck finns
-                textFinns = True        ' markerar att faddertext föreligger
-                Exit For
-            End If
-        Next
-
-        If Not textFinns Then cn.Close() : f.Close() : Ladda_Fadder(pn, MouseButtons.Left) : Exit Sub      ' lämnar rutinen om ingen text har matats in
-
+        ' Boxes 0 to UBound(Text_FadNr) - 1 are read. With every box empty nothing is inserted,
+        ' and the form is still closed and reloaded below.
         For i = 0 To max - 1
             If Not Text_FadNr(i).Text = "" Or Not Text_FadText(i).Text = "" Then
                 fadNr = 0
