@@ -109,7 +109,6 @@ Partial Module modSokning
                 End If
             End If
         Next i
-        If MinHittaGrad = 100 Then MinHittaGrad = 0
         onr = onr & " HAVING Count(" & sel(iMinGrad) & ") >= " & Grad
 
         If HittaGrad > 0 Then
