@@ -1483,6 +1483,7 @@ Err:
         Dim ID As Long
         Dim i, j, k As Integer
         Dim Data As String
+        Dim kopieringsFel As Boolean = False
         reader = simpleCommand.ExecuteReader()
         Do While reader.Read()
             j = 0
@@ -1503,14 +1504,21 @@ Err:
                     cmnd.Parameters.AddWithValue("?", ID)
                     cmnd.Parameters.AddWithValue("?", j)
                     cmnd.Parameters.AddWithValue("?", Data)
+                    Err.Clear()
                     cmnd.ExecuteNonQuery()
+                    If Err.Number <> 0 Then kopieringsFel = True
                 End If
             Next
         Loop
         cn.Close()
 
         ' The old table is dropped only after all rows are copied and the connection is closed.
-        Call Tabell_Drop(Dbase, oldNotisTabell)
+        ' When a row could not be copied, the old table is kept and stays in use.
+        If kopieringsFel Then
+            tb(3) = oldNotisTabell
+        Else
+            Call Tabell_Drop(Dbase, oldNotisTabell)
+        End If
     End Sub
 
     Private Sub SkapaTabell_X_Ladda(ByVal Titel As String, ByVal typ As Integer, ByVal antalFalt As Integer, ByVal xNr_forstaLediga As Integer)

@@ -145,6 +145,15 @@ Public Class TabellTests
                 Assert.DoesNotContain("1:Soldat", Tabeller(fil))
                 MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:6, 2", "OK")
                 Assert.Equal(9, SkapaXTabell.Controls.OfType(Of TextBox).Count())
+                ' Notes in the old layout, and a table of the new name that takes no rows: the old stays.
+                Kör(fil, "CREATE TABLE Gamla (Personnr INTEGER, N1 TEXT, N2 TEXT, N3 TEXT, N4 TEXT, N5 TEXT, N6 TEXT, N7 TEXT, N8 TEXT, N9 TEXT, N10 TEXT)")
+                Kör(fil, "INSERT INTO Gamla (Personnr, N1) SELECT Personnr, TextFält FROM Notis")
+                Kör(fil, "DROP TABLE Notis")
+                Kör(fil, "ALTER TABLE Gamla RENAME TO Notis")
+                Kör(fil, "CREATE TABLE Notiser (Personnr INTEGER, Rad TEXT)")
+                MedSvar(Sub() Tabell_LaggTill(fil, "Lägg till tabell"), "text:notis")
+                Assert.Equal("Snickare", Värde(fil, "SELECT N1 FROM Notis WHERE Personnr = 1"))
+                Assert.Equal("Notis", tb(3))
             End Sub)
     End Sub
 
