@@ -1230,11 +1230,11 @@ Err:
                     stmt = "DELETE * FROM [" & tabell & "] " & _
                         " WHERE [" & hittatFält & "] = " & 0
                     dcm = New OleDb.OleDbCommand(stmt, cn)
-                    dr = dcm.ExecuteReader()
-                    While dr.Read()
+                    ' One log line and one count per deleted row.
+                    For k = 1 To dcm.ExecuteNonQuery()
                         refdata += tabell & " " & sokFalt & " " & 0 & vbCrLf
                         je2 += 1
-                    End While
+                    Next
                     ' DoEvents lets the progress label repaint between tables.
                     System.Windows.Forms.Application.DoEvents()
                 End If
