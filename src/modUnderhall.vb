@@ -2682,6 +2682,8 @@ Err:
                     Exit For
                 End If
             End If
+            ' Without a match no table name is returned.
+            aktTabell = ""
         Next
         cn.Close()
         Tabell_Xnr_Exist = aktTabell
@@ -2699,6 +2701,7 @@ Err:
                 If LCase(Right(tabell, 1 + Len(tabNamn))) = ":" & LCase(tabNamn) Then Exit For
             End If
         Next
+        If i > 9 Then tabell = ""
         XTabell_Exist = tabell
     End Function
 End Module

@@ -35,6 +35,8 @@ Public Class ArkivTests
                 Assert.Contains("1 FILE " & Path.GetFileName(fil), text)
                 Assert.Contains("Karl", text)
                 Assert.Contains("2 DATE 12 JUN 1874", text)
+                ' An occupation, with no X table Yrke, becomes a note.
+                File.WriteAllText(ged, text.Replace("1 EVEN Snickare", "1 OCCU Snickare"))
 
                 Dim ny As String = NyDatabas()
                 Ladda_Import(MouseButtons.Left)
@@ -42,6 +44,7 @@ Public Class ArkivTests
                 Import_OK()
                 Assert.Equal(3L, CLng(Värde(ny, "SELECT COUNT(*) FROM Personer")))
                 Assert.Equal("Erik", Värde(ny, "SELECT p.Förnamn FROM Barn b JOIN Personer p ON p.Personnr = b.Personnr"))
+                Assert.Equal("Yrke: Snickare", Värde(ny, "SELECT TextFält FROM Notis"))
             End Sub)
     End Sub
 End Class
