@@ -1097,12 +1097,17 @@ Err:
             Dim DBEngine = New DAO.DBEngine()
             ' DAO CompactDatabase writes a new file and needs the destination not to exist. The
             ' original file is left in place.
+            Err.Clear()
             DBEngine.CompactDatabase(DBName, ny)
-            txt = ny & " är den nya packade databasen." & vbCrLf & vbCrLf
+            If Err.Number <> 0 Then
+                MsgBox(Err.Description, MsgBoxStyle.Exclamation, Rubrik)
+            Else
+                txt = ny & " är den nya packade databasen." & vbCrLf & vbCrLf
 
 
-            txt += "Ska den öppnas nu?"
-            If MsgBox(txt, MsgBoxStyle.YesNo + MsgBoxStyle.Information, Rubrik) = MsgBoxResult.Yes Then Call OppnaDatabas(ny)
+                txt += "Ska den öppnas nu?"
+                If MsgBox(txt, MsgBoxStyle.YesNo + MsgBoxStyle.Information, Rubrik) = MsgBoxResult.Yes Then Call OppnaDatabas(ny)
+            End If
         End If
         MDIBranero.Cursor = Cursors.Default
     End Sub

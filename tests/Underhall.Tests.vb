@@ -102,6 +102,10 @@ Public Class UnderhallTests
         Dim kopia As String = fil.Substring(0, fil.Length - 4) & "_2.ddb"
         Assert.Equal(3L, CLng(Värde(kopia, "SELECT COUNT(*) FROM Personer")))
         Assert.Equal(kopia, DBName)
+        ' A second pack of the same file finds the copy there: the error is shown, nothing opened.
+        OppnaDatabas(fil)
+        MedSvar(Sub() PackaDatabas("Packa databas", MouseButtons.Left), "OK", "Yes")
+        Assert.Equal(fil, DBName)
     End Sub
 
     <Fact>
