@@ -969,7 +969,7 @@ Module modBilder
         If f Is BildFonster Then
             saveImage = bild.Image
         ElseIf f Is Bilder Then
-            saveImage = tumme(0).Image
+            saveImage = tumme(AktuellStorBild).Image
         End If
 
         Dim Dialog As New SaveFileDialog With {

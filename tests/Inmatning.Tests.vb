@@ -145,6 +145,27 @@ Public Class InmatningMerTests
     End Sub
 
     <Fact>
+    Public Sub ThePictureShownLargeIsSavedAndAddedAsTheNewestPicture()
+        Dim fil As String = FamiljeDatabas(1)
+        Dim namn() As String = Enumerable.Range(0, 3).Select(Function(i) IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".jpg")).ToArray()
+        For i As Integer = 0 To 1
+            Using b As New Bitmap(40 - 10 * i, 30)
+                b.Save(namn(i), Imaging.ImageFormat.Jpeg)
+            End Using
+            Kör(fil, "INSERT INTO Bilder (Personnr, Ordning, Bildnamn) VALUES (1, " & (i + 1) & ", '" & namn(i) & "')")
+        Next
+        Pro(Sub()
+                Ladda_Bilder(1, MouseButtons.Left)
+                TogglaLage(0, 1)
+                MedSvar(Sub() SparaBild(Bilder), "fil:" & namn(2))
+            End Sub)
+        Using b As New Bitmap(namn(2))
+            Assert.Equal(30, b.Width)
+        End Using
+        Assert.Equal(namn(2), Värde(fil, "SELECT Bildnamn FROM Bilder WHERE Personnr = 1 AND Ordning = 3"))
+    End Sub
+
+    <Fact>
     Public Sub WebAddressAndHeadingAreStoredInPerswebAndListed()
         Dim fil As String = FamiljeDatabas(1)
         Ladda_PersWeb(AktuellPerson, MouseButtons.Left)
