@@ -1619,15 +1619,13 @@ Klart:
         'Skapa Labels som behövs
         For i = 0 To 6
             If i = 0 Then
-                ' This assigns the global Person, not PersonK. While a copy window is open, Person
-                ' refers to labels on AktuellPersonK. VisaMakarOchBarn uses Person(0).ForeColor
-                ' for children without their own family, so that colour is then taken from the
-                ' copy window.
-                Person = New ClsPersonLabel(AktuellPersonK)
+                ' PersonK holds the person labels only until it is made anew for the family
+                ' labels below; the global Person stays with the main window's labels.
+                PersonK = New ClsPersonLabel(AktuellPersonK)
             Else
-                Person.AddNewLabel()
+                PersonK.AddNewLabel()
             End If
-            pRutaK(i) = Person(i)
+            pRutaK(i) = PersonK(i)
             pRutaK(i).Name = "Person" & i
         Next i
 

@@ -82,15 +82,16 @@ Module modImportText
             ' marriages, children.
             iHöjd = .ClientRectangle.Height / 4
 
+            Dim kPersoner As ClsPersonLabel = Nothing
             For i = 0 To 16
                 If i = 0 Then
-                    ' Person is reassigned here, so afterwards it refers to this form's labels;
-                    ' Item(i) must return the i-th label created.
-                    Person = New ClsPersonLabel(KlicknDrop)
+                    ' The labels get their own set, so the global Person stays with the main
+                    ' window's labels; Item(i) must return the i-th label created.
+                    kPersoner = New ClsPersonLabel(KlicknDrop)
                 Else
-                    Person.AddNewLabel()
+                    kPersoner.AddNewLabel()
                 End If
-                kRuta(i) = Person.Item(i)
+                kRuta(i) = kPersoner.Item(i)
                 kRuta(i).Height = iHöjd
                 ' KlicknDropMouseDown reads the index with Mid(Name, 8), so the "kPerson" prefix
                 ' must stay 7 characters.

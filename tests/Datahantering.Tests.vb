@@ -134,6 +134,24 @@ Public Class KlicknDropTests
     End Sub
 
     <Fact>
+    Public Sub ChildLabelsPastThe25thGoToTheMainWindowWhileTheCopyOrKlicknDropIsOpen()
+        Dim fil As String = FamiljeDatabas(1)
+        Dim barn As String = "WITH RECURSIVE n(i) AS (SELECT {0} UNION ALL SELECT i + 1 FROM n WHERE i < {1}) "
+        Kör(fil, String.Format(barn, 10, 36) & "INSERT INTO Personer (Personnr, Kön, Förnamn, Efternamn) SELECT i, 'M', 'Barn' || i, 'Berg' FROM n")
+        Kör(fil, String.Format(barn, 10, 35) & "INSERT INTO Barn (Familjenr, Ordning, Personnr) SELECT 1, i - 8, i FROM n")
+        Pro(Sub()
+                AktuellPersonK_Ladda(MouseButtons.Left)
+                VisaNyPerson(AktuellPerson, 1)
+                Assert.Same(AktuellPerson, bRuta(27).Parent)
+                AktuellPersonK.Close()
+                Kör(fil, "INSERT INTO Barn (Familjenr, Ordning, Personnr) VALUES (1, 28, 36)")
+                Ladda_KlicknDrop(MouseButtons.Left)
+                VisaNyPerson(AktuellPerson, 1)
+                Assert.Same(AktuellPerson, bRuta(28).Parent)
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AFarmIsStoredWithItsTextAndListed()
         Dim fil As String = FamiljeDatabas(1)
         Pro(Sub()
