@@ -15,6 +15,14 @@ Partial Module modSokning
         Dim FamListPnr(0) As Long
         Dim tCommand As OleDbCommand
         Dim NRader As Integer
+        ' The hits go to the list, count and number array of the search window that asked.
+        Dim lView As ListView = SokningLViewResultat
+        Dim lblAntal As ToolStripLabel = lbl_Antal_Sokning
+        Dim ListPnr() As Long
+        If f Is SokningK Then
+            lView = SokningLViewResultatK
+            lblAntal = lbl_Antal_SokningK
+        End If
 
         Dim dbConn11 As New OleDbConnection(ConnString(""))
         dbConn11.Open()
@@ -49,27 +57,27 @@ Partial Module modSokning
         Dim b As Integer
 
         'Header updaten
-        For j = 0 To SokningLViewResultat.Columns.Count - 1
-            SokningLViewResultat.Columns.Clear()
+        For j = 0 To lView.Columns.Count - 1
+            lView.Columns.Clear()
         Next j
 
         For j = 0 To NRader - 1
-            SokningLViewResultat.Columns.Add(pf(Grad_Ut(j)), 100,
+            lView.Columns.Add(pf(Grad_Ut(j)), 100,
                                              System.Windows.Forms.HorizontalAlignment.Left)
         Next j
 
-        SokningLViewResultat.Items.Clear()
-        SokningLViewResultat.Visible = False
-        lbl_Antal_Sokning.Text = ""
+        lView.Items.Clear()
+        lView.Visible = False
+        lblAntal.Text = ""
 
-        i1 = SokningLViewResultat.Columns.Count
+        i1 = lView.Columns.Count
         b = 0
         For j = 0 To i1 - 1
-            b = b + SokningLViewResultat.Columns(j).Width
+            b = b + lView.Columns(j).Width
         Next j
 
         ReDim listItemR1(0)
-        ReDim SokningListPnr(0)
+        ReDim ListPnr(0)
 
         For kk = 0 To UBound(FamListPnr)
             For j = 0 To NRader - 1
@@ -80,23 +88,24 @@ Partial Module modSokning
             Next j
 
             lvItem = New ListViewItem(listItemR1)
-            SokningLViewResultat.Items.Add(lvItem)
+            lView.Items.Add(lvItem)
 
-            If UBound(SokningListPnr) < k Then
-                ReDim Preserve SokningListPnr(k)
+            If UBound(ListPnr) < k Then
+                ReDim Preserve ListPnr(k)
             End If
-            SokningListPnr(k) = FamListPnr(kk)
+            ListPnr(k) = FamListPnr(kk)
             k += 1
         Next kk
 
         Rs.Close()
         dbConn11.Close()
+        If f Is SokningK Then SokningListPnrK = ListPnr Else SokningListPnr = ListPnr
 
-        SokningLViewResultat.Visible = True
-        lbl_Antal_Sokning.Text = k
+        lView.Visible = True
+        lblAntal.Text = k
 
         f.FormBorderStyle = FormBorderStyle.Sizable
-        f.Width = SokningLViewResultat.Left + b + 20 + f.Width - f.ClientRectangle.Width
+        f.Width = lView.Left + b + 20 + f.Width - f.ClientRectangle.Width
         Resize_Sokning(f)
 
         MDIBranero.Cursor = Cursors.Default

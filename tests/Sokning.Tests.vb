@@ -24,6 +24,13 @@ Public Class SokningTests
         Text_Sort(3).Text = "1"
         OKSokning(Sokning)
         Assert.Equal({3L, 1L, 4L, 5L}, SokningListPnr.Take(4).ToArray())
+        ' A foster search in the copy lists in the copy.
+        Kör(fil, "INSERT INTO Barn (Familjenr, Ordning, Personnr) VALUES (1, 2, -4)")
+        Ladda_Sokning_Kopia(MouseButtons.Left)
+        Text_SokK(0).Text = "fost"
+        OKSokningK(SokningK)
+        Assert.Equal({4L}, SokningListPnrK)
+        Assert.Equal(1, SokningLViewResultatK.Items.Count)
     End Sub
 
     <Fact>
