@@ -229,7 +229,7 @@ Partial Module modFilhant
 
     Public Sub Ladda_RefGardText(ByVal gard As String, ByVal ort As String, ByVal musKnapp As MouseButtons)
         On Error Resume Next
-        If IsFormOpen(RefGardInmat) AndAlso gard = Text_Refgard(0).Text Then
+        If IsFormOpen(RefGardInmat) AndAlso gard = Text_Refgard(0).Text AndAlso ort = Text_Refgard(1).Text Then
             If musKnapp = MouseButtons.Right Then
                 RefGardInmat.Close()
             ElseIf musKnapp = MouseButtons.Left Then

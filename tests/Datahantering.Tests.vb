@@ -163,5 +163,9 @@ Public Class KlicknDropTests
                 OKForm(RefGardInmat, MouseButtons.Left)
             End Sub)
         Assert.Equal("Kronohemman, 1/4 mantal", Värde(fil, "SELECT Text FROM RefGard WHERE Gard = 'Norrgården' AND Ort = 'Marma'"))
+        ' A farm of the same name in another place is loaded into the open window.
+        Kör(fil, "INSERT INTO RefGard (Gard, Ort, Text) VALUES ('Norrgården', 'Tierp', 'Skattehemman')")
+        Pro(Sub() Ladda_RefGardText("Norrgården", "Tierp", MouseButtons.Left))
+        Assert.Equal("Skattehemman", Text_Refgard(2).Text)
     End Sub
 End Class
