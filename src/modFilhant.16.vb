@@ -132,8 +132,8 @@ Partial Module modFilhant
         Next
         nyvisnings = Strings.Left(nyvisnings, Len(nyvisnings) - 1)
 
-        ' A layout equal to visningDefault is neither saved nor assigned to visning.
-        If nyvisnings <> visningDefault Then
+        ' Only a changed layout is saved and assigned to visning.
+        If nyvisnings <> visning Then
             visning = nyvisnings
             Spara_Inst("Program", "visning", visning, "")
         End If

@@ -54,6 +54,14 @@ Public Class OvrigtTests
                 Installning.chkAutotext.Checked = False
                 Installning_Prog_OK(MouseButtons.Left)
                 Assert.Equal("False", Hamta_Inst("Program", "autotext"))
+                ' A field order changed and then set back to the default is saved both times.
+                For Each ordning As String() In {New String() {"2", "1", "3_0_4_5_7"}, New String() {"1", "2", visningDefault}}
+                    Installningar_Prog_Ladda(MouseButtons.Left)
+                    Installning.txtInmat0.Text = ordning(0)
+                    Installning.txtInmat3.Text = ordning(1)
+                    Installning_Prog_OK(MouseButtons.Left)
+                    Assert.Equal(ordning(2), Hamta_Inst("Program", "visning"))
+                Next
                 Installningar_Prog_Ladda(MouseButtons.Left)
                 ColorAterstall(10)
                 Assert.Equal(gFarg(2).ToArgb(), Color_ARGB(10).ToArgb())
