@@ -1062,6 +1062,7 @@ Err:
                     If Dir(filename) <> "" Then Kill(filename)
                 Else
                     MsgBox("Databasen finns redan och kan inte skrivas över!", MsgBoxStyle.Exclamation)
+                    StangningPågår = False
                     Exit Sub
                 End If
             End If

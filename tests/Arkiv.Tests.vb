@@ -61,6 +61,9 @@ Public Class ArkivFilTests
         MedSvar(Sub() Huvud.NyDatabasMenu.PerformClick(), "fil:" & fil, "Yes", "OK")
         Assert.Equal(fil, DBName)
         Assert.Equal(senast, File.GetLastWriteTime(fil))
+        ' After the refusal, closing the person window still asks first.
+        MedSvar(Sub() AktuellPerson.Close(), "No")
+        Assert.True(IsFormOpen(AktuellPerson))
     End Sub
 
     <Fact>
