@@ -601,6 +601,7 @@ Partial Module modFilhant
         ' This routine writes to txtRelation and leaves lblTextKontroll unchanged.
         Relation.txtRelation.Text = infoText
         Relation.txtRelation.Tag = fn
+        sqlcn.Close()
     End Sub
 
     ''' Textinformation om hur denna funktion fungerar
