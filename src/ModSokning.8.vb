@@ -83,6 +83,7 @@ Partial Module modSokning
 			strPers1Sok = "SELECT DISTINCT [" & vf(0) & "] FROM [" & tb(6) & "] WHERE "
 			' A dash gives a range, so "10-25" becomes >= 10 AND <= 25; without one a single
 			' family number is matched.
+			Err.Clear()
 			i = InStr(1, strAktFnr, "-", vbTextCompare)
 			If i > 0 Then
                 FStartFnr = CLng(Left(strAktFnr, i - 1))
@@ -100,6 +101,13 @@ Partial Module modSokning
 			Con.Open()
 			
 			Dim myReader1 As OleDbDataReader = cmdPers1sok.ExecuteReader
+			' A number that could not be read, or a failed query, is shown and nothing is listed.
+			If Err.Number <> 0 Then
+				MsgBox(Err.Description, MsgBoxStyle.Exclamation)
+				Con.Close()
+				MDIBranero.Cursor = Cursors.Default
+				Exit Sub
+			End If
 			Dim RecAntal As Long = 0
 			
 			FNrSvar(0) = 0

@@ -43,6 +43,11 @@ Public Class SokningTests
                 Text_SokFam(2).Text = "karl"
                 OKSokFam(SokFamilj)
                 Assert.Equal(1, SokFamLViewResultat.Items.Count)
+                ' A family number range that is not a number is refused, not read as 0.
+                Text_SokFam(2).Text = ""
+                Text_SokFam(0).Text = "x-5"
+                MedSvar(Sub() OKSokFam(SokFamilj), "OK")
+                Assert.Equal(0, SokFamLViewResultat.Items.Count)
                 Ladda_SokForalder(MouseButtons.Left)
                 Text_SokFor(7).Text = "erik"
                 OKSokForalder(SokForalder)
