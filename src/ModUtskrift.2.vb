@@ -42,7 +42,11 @@ Partial Module ModUtskrift
                     FörstaSida = DlgPrint.Document.PrinterSettings.FromPage
                     SistaSida = DlgPrint.Document.PrinterSettings.ToPage
 
+                    ' The PDF printer writes to the built file name, which is opened once printed.
+                    .Document.PrinterSettings.PrintFileName = pdfFil
+                    .Document.PrinterSettings.PrintToFile = True
                     Ppd.Document.Print()
+                    HyperJump(pdfFil)
                 End If
             End With
 
@@ -51,10 +55,9 @@ Partial Module ModUtskrift
             MsgBox("Print Error: " & ex.Message)
         End Try
 
-        HyperJump(pdfFil)
-
-        ' Restores the default printer even if printing failed, because the Catch above does not
-        ' return.
+        ' Restores printing to the printer and the default printer even if printing failed,
+        ' because the Catch above does not return.
+        Ppd.Document.PrinterSettings.PrintToFile = False
         Shell(String.Format("rundll32 printui.dll,PrintUIEntry /y /n ""{0}""", OldPrinterName))
 
 
