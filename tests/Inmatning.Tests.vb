@@ -147,7 +147,8 @@ Public Class InmatningMerTests
     <Fact>
     Public Sub ThePictureShownLargeIsSavedAndAddedAsTheNewestPicture()
         Dim fil As String = FamiljeDatabas(1)
-        Dim namn() As String = Enumerable.Range(0, 3).Select(Function(i) IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".jpg")).ToArray()
+        ' Each picture in a folder of its own: the file dialog lists the folder it last used.
+        Dim namn() As String = Enumerable.Range(0, 3).Select(Function(i) IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName, "bild.jpg")).ToArray()
         For i As Integer = 0 To 1
             Using b As New Bitmap(40 - 10 * i, 30)
                 b.Save(namn(i), Imaging.ImageFormat.Jpeg)
