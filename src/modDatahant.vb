@@ -1600,7 +1600,6 @@ Module modDatahant
         web = Referens_Data_ID1_ID2(tabell, ID1, ID2, 3)
         msg = Referens_Data_ID1_ID2(tabell, ID1, ID2, 4)
 
-
         ' A non-empty argument replaces the value. An empty one keeps what Referens_Data_ID1_ID2
         ' returned for that column (2 image folder, 3 web, 4 text).
         If Not bildIn = "" Then bild = bildIn
