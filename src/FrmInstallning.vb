@@ -197,7 +197,7 @@ Partial Public Class FrmInstallning
                 ' Program/Farg20. For example, A=255, R=18, G=52, B=86 gives "FF123456". The reset
                 ' handler writes the same key in the same format, so whatever reads it sees one
                 ' format.
-                Call Spara_Inst("Program", "Farg20", (Hex(i_farg.A).PadLeft(2, "0"c) + Hex(i_farg.R).PadLeft(2, "0"c) + Hex(i_farg.G).PadLeft(2, "0"c) + Hex(i_farg.B).PadLeft(2, "0"c)), "")
+                Call Spara_Inst("Program", "Farg20", i_farg.ToArgb().ToString("X8"), "")
 
             End If
         End With
@@ -211,7 +211,7 @@ Partial Public Class FrmInstallning
         With MDIBranero
             ' The background is applied before it is saved, as in BtnBakgrund_Click.
             .MDIBranero_BackColor(bakgr_farg)
-            Call Spara_Inst("Program", "Farg20", (Hex(bakgr_farg.A).PadLeft(2, "0"c) + Hex(bakgr_farg.R).PadLeft(2, "0"c) + Hex(bakgr_farg.G).PadLeft(2, "0"c) + Hex(bakgr_farg.B).PadLeft(2, "0"c)), "")
+            Call Spara_Inst("Program", "Farg20", bakgr_farg.ToArgb().ToString("X8"), "")
 
         End With
     End Sub

@@ -407,7 +407,7 @@ Partial Module modFilhant
     If Index = 3 Then Installning.btnfarg3.BackColor = sFarg
     If Index = 4 Then Installning.btnfarg4.BackColor = sFarg
 
-    Spara_Inst("Program", "Farg" & CStr(Index), Hex(sFarg.A).PadLeft(2, "0"c) & Hex(sFarg.R).PadLeft(2, "0"c) & Hex(sFarg.G).PadLeft(2, "0"c) & Hex(sFarg.B).PadLeft(2, "0"c), "")
+    Spara_Inst("Program", "Farg" & CStr(Index), sFarg.ToArgb().ToString("X8"), "")
 
     If Index = 10 Then
       Installning.txtFosterbarn.BackColor = sFarg
@@ -458,7 +458,7 @@ Partial Module modFilhant
         If i = 2 Then Installning.btnfarg2.BackColor = gFarg(i)
         If i = 3 Then Installning.btnfarg3.BackColor = gFarg(i)
         If i = 4 Then Installning.btnfarg4.BackColor = gFarg(i)
-        Spara_Inst("Program", "Farg" & CStr(i), Hex(sFarg.A).PadLeft(2, "0"c) & Hex(sFarg.R).PadLeft(2, "0"c) & Hex(sFarg.G).PadLeft(2, "0"c) & Hex(sFarg.B).PadLeft(2, "0"c), "")
+        Spara_Inst("Program", "Farg" & CStr(i), sFarg.ToArgb().ToString("X8"), "")
       Next i
     End If
 
